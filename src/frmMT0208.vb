@@ -1133,7 +1133,7 @@ Public Class frmMT0208
 
             .CntHP.mcntHP_Init() 'もし何もない場合空白にする。
             .CntHP.mcntHP_NAME(0) = gHeaderTitle 'タイトル　帳票設定を読み込む
-            .CntHP.mcntHP_NAME(1) = gstrName
+            .CntHP.mcntHP_NAME(1) = gstrIni名称
             .CntHP.mcntHP_NAME(2) = gstrVER ''ＣＯＭver ＤＢ内容の変更時にはver上げる。
             .CntHP.mcntHP_NAME(3) = "店舗番号:"
             .CntHP.mcntHP_NAME(4) = Format(gintIni店舗, "####0")

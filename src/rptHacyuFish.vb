@@ -1,0 +1,4 @@
+' SKELETON
+Public Class rptHacyuFish
+    Inherits DataDynamics.ActiveReports.ActiveReport
+End Class
