@@ -51,6 +51,7 @@ Namespace Frmモニター明細
             Me.FormBorderStyle = FormBorderStyle.FixedDialog
             Me.StartPosition = FormStartPosition.CenterScreen
             Me.ControlBox = False
+            Me.ShowInTaskbar = False
             Me.Controls.Add(lblMsg)
             Me.Controls.Add(pbar)
             subPara_new()
@@ -61,11 +62,17 @@ Namespace Frmモニター明細
             gPara取得M = New Para取得M(mstr取得項目.Keys.Max) {}
         End Sub
 
-        Private Sub mFrmモニター明細_Shown(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Shown
+        ''' <summary>
+        ''' Shows the form while the extraction runs, then hides it. It runs the work itself rather
+        ''' than from a modal loop, whose timers Mono leaves unfired when it is entered from a key.
+        ''' </summary>
+        Public Shadows Function ShowDialog() As DialogResult
+            Me.Show()
             Me.Refresh()
             subExtract()
-            Me.Close()
-        End Sub
+            Me.Hide()
+            Return DialogResult.OK
+        End Function
 
         ''' <summary>One parameterised SELECT on the company's order lines of gintTABLE.</summary>
         Private Sub subExtract()

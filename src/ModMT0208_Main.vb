@@ -77,9 +77,12 @@ Public Module ModMT0208_Main
 
     Public gFrmモニター明細 As New Frmモニター明細.mFrmモニター明細
 
-    ''' <summary>Standalone start: frmMT0208 makes its own clsCommDB.</summary>
+    ''' <summary>
+    ''' Standalone start: frmMT0208 makes its own clsCommDB. It is shown modally, because under Mono
+    ''' Application.Run does not return when its form closes inside the range screen's modal loop.
+    ''' </summary>
     Public Sub Main()
-        Application.Run(New frmMT0208())
+        Call New frmMT0208().ShowDialog()
     End Sub
 
 End Module

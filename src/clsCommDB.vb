@@ -175,7 +175,7 @@ Namespace clsCommDB
         Public Function pfcCSV_Write_Item(ByVal strPGMID As String, ByVal blnAppend As Boolean, ByVal strData As String) As Boolean
             Try
                 Using objWriter As New IO.StreamWriter(mstrCSV_Write_File_Name, blnAppend, Shift_JIS)
-                    objWriter.WriteLine(strData.TrimEnd(ControlChars.Cr, ControlChars.Lf))
+                    objWriter.Write(strData.TrimEnd(ControlChars.Cr, ControlChars.Lf) & vbNewLine)
                 End Using
                 Return True
             Catch ex As Exception
