@@ -243,6 +243,8 @@ Public Class frmMT0208
     Private mintBakGot_e As Integer
     Private mblnkisetFree_Get As Boolean
     Private mblnCalledFromMenu As Boolean
+    ' Set when the screen definition can't be read: Close() doesn't stop Load or Shown.
+    Private mblnXml_Err As Boolean
 #End Region
 
     ''' <summary>
@@ -269,6 +271,7 @@ Public Class frmMT0208
                     If .FncGET_MSG(90, 90) = True Then MsgBox(.mstrMsg_1)
                 End With
                 objReader.Close()
+                mblnXml_Err = True
                 Me.Close()
             End Try
         Else
@@ -1033,6 +1036,7 @@ Public Class frmMT0208
         ' parses the command line.
         mstrCommand = Command()
         Call subXml_画面定義_Read()
+        If mblnXml_Err Then Exit Sub
 
         '   システムのデータセット
         objSYSTM = New clsSYSTM.mclsSYSTM
@@ -1241,6 +1245,7 @@ Public Class frmMT0208
     Private Sub frmMT0208_Shown(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Shown
         ' Runs after Load has finished setting up the child, and returns only when the child
         ' closes.
+        If mblnXml_Err Then Exit Sub
         gFrmプリント範囲.ShowDialog()
     End Sub
 #End Region

@@ -334,10 +334,12 @@ Public Class rptHacyu1
         '非表示項目
         If gintNotUse > 0 Then
             txtDKINS.Visible = False
+            txtDKEIS.Visible = False
             txtTDKEI.Visible = False
 
             If gintNotUse = 2 Then
                 txtUKINS.Visible = False
+                txtUKEIS.Visible = False
                 txtTUKEI.Visible = False
             End If
         End If

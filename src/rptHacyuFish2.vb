@@ -375,12 +375,15 @@ Public Class rptHacyuFish2
 
         'set 消費税区分
         If 0 < gintNotUse Then
-            ' Any positive gintNotUse hides txtDKINS and txtTDKEI. A value of 2 also hides
-            ' txtUKINS and txtTUKEI. A value of 0 or less shows all four.
+            ' Any positive gintNotUse hides the cost columns txtDKINS, txtDKEIS and txtTDKEI. A
+            ' value of 2 also hides the retail columns txtUKINS, txtUKEIS and txtTUKEI. A value of 0
+            ' or less shows all six.
             Me.txtDKINS.Visible = False
+            Me.txtDKEIS.Visible = False
             Me.txtTDKEI.Visible = False
             If 2 = gintNotUse Then
                 Me.txtUKINS.Visible = False
+                Me.txtUKEIS.Visible = False
                 Me.txtTUKEI.Visible = False
             End If
         End If

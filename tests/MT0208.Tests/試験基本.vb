@@ -32,14 +32,22 @@ Public MustInherit Class 試験基本
         Return objCommDB
     End Function
 
-    ''' <summary>Writes the default screen definition with record strName's field intField set to strValue.</summary>
+    ''' <summary>Sets element strName of an XML file of the program to what fncValue makes of its old text.</summary>
+    Protected Shared Sub sub要素変更(ByVal strFile As String, ByVal strName As String, ByVal fncValue As Func(Of String, String))
+        Dim strXml As String = System.Text.RegularExpressions.Regex.Replace(File.ReadAllText(strFile, Shift_JIS),
+            "<" & strName & "( />|>([^<]*)</" & strName & ">)",
+            Function(m) "<" & strName & ">" & fncValue(m.Groups(2).Value) & "</" & strName & ">")
+        File.WriteAllText(strFile, strXml, Shift_JIS)
+    End Sub
+
+    ''' <summary>Field intField of record strName of the screen definition, written with its defaults first.</summary>
     Protected Shared Sub sub画面定義変更(ByVal strName As String, ByVal intField As Integer, ByVal strValue As String)
-        画面操作.Run(Function() New frmMT0208(), AddressOf fnc終了)
-        Dim strXml As String = File.ReadAllText(mstr画面定義, Shift_JIS)
-        Dim strOld As String = System.Text.RegularExpressions.Regex.Match(strXml, "<" & strName & ">([^<]*)<").Groups(1).Value
-        Dim strData As String() = strOld.Split(","c)
-        strData(intField) = strValue
-        File.WriteAllText(mstr画面定義, strXml.Replace(strOld, String.Join(",", strData)), Shift_JIS)
+        If Not File.Exists(mstr画面定義) Then 画面操作.Run(Function() New frmMT0208(), AddressOf fnc終了)
+        sub要素変更(mstr画面定義, strName, Function(strOld)
+                                            Dim strData As String() = strOld.Split(","c)
+                                            strData(intField) = strValue
+                                            Return String.Join(",", strData)
+                                        End Function)
     End Sub
 
     ''' <summary>The range screen of the running program.</summary>
