@@ -51,16 +51,7 @@ Public Module ModMT0208_Main
     Public gintSTART_Time As Integer
 
     ''' <summary>Company name, address and numbers printed on the slips.</summary>
-    Public Structure SystmInfo
-        Dim mstrNM As String
-        Dim mstrZIPCD As String
-        Dim mstrADDR1 As String
-        Dim mstrADDR2 As String
-        Dim mstrTEL As String
-        Dim mstrFAX As String
-        Dim mintHADENGYO As Integer
-    End Structure
-    Public gudtSystmInfo As SystmInfo
+    Public gudtSystmInfo As clsSYSTM.mclsSYSTM.Data
 
     Public gint期首 As Integer
     Public gint締日 As Integer
