@@ -101,4 +101,36 @@ Public Class 範囲画面試験
         Assert.Equal(ConnectionState.Open, objCommDB.mcnnMate.State)
         objCommDB.mcnnMate.Close()
     End Sub
+    <Fact>
+    Public Sub 店舗を出さない定義では店舗一覧で選んだ店舗が入る()
+        sub画面定義変更("Xml店舗", 2, "0000")
+        Dim strStore As String = Nothing
+        画面操作.Run(Function() New frmMT0208(),
+                 Function()
+                     Dim frm = 画面操作.fncForm(Of Frmプリント範囲.mFrm店舗選択)()
+                     If frm Is Nothing Then Return False
+                     frm.lst店舗.SelectedIndex = 1
+                     frm.btnOK.PerformClick()
+                     Return True
+                 End Function,
+                 Function()
+                     If fnc範囲() Is Nothing Then Return False
+                     strStore = fnc範囲().txt店舗From.Text & "～" & fnc範囲().txt店舗To.Text & "|" & fnc範囲().txt店舗From.Visible
+                     Return fnc終了()
+                 End Function)
+        Assert.Equal("2～2|False", strStore)
+    End Sub
+
+    <Fact>
+    Public Sub 処理店舗の設定があれば店舗はその店舗に決まる()
+        sub要素変更(mstr初期設定, "Xml処理店舗", Function(s) "2")
+        Dim strStore As String = Nothing
+        画面操作.Run(Function() New frmMT0208(),
+                 Function()
+                     If fnc範囲() Is Nothing Then Return False
+                     strStore = fnc範囲().txt店舗From.Text & "～" & fnc範囲().txt店舗To.Text & "|" & fnc範囲().txt店舗From.ReadOnly
+                     Return fnc終了()
+                 End Function)
+        Assert.Equal("2～2|True", strStore)
+    End Sub
 End Class
