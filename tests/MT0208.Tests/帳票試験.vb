@@ -6,11 +6,10 @@ Public Class 帳票試験
 
     ''' <summary>A step that runs sub once the range screen is up (after Load has set the globals).</summary>
     Private Shared Function fnc設定(ByVal sub設定 As Action) As Func(Of Boolean)
-        Return Function()
-                   If fnc範囲() Is Nothing Then Return False
-                   sub設定()
-                   Return True
-               End Function
+        Return fnc範囲で(Function(f)
+                          sub設定()
+                          Return True
+                      End Function)
     End Function
 
     ''' <summary>Starts the program, runs the steps, presses F5 and gives the pages of the preview.</summary>

@@ -10,13 +10,12 @@ Public Class 抽出CSV試験
 
     ''' <summary>A step that sets the From and To boxes of a condition.</summary>
     Private Shared Function fnc範囲入力(ByVal fncBox As Func(Of Frmプリント範囲.mFrmプリント範囲, System.Windows.Forms.TextBox()), ByVal strFrom As String, ByVal strTo As String) As Func(Of Boolean)
-        Return Function()
-                   If fnc範囲() Is Nothing Then Return False
-                   Dim txt = fncBox(fnc範囲())
-                   txt(0).Text = strFrom
-                   txt(1).Text = strTo
-                   Return True
-               End Function
+        Return fnc範囲で(Function(f)
+                          Dim txt = fncBox(f)
+                          txt(0).Text = strFrom
+                          txt(1).Text = strTo
+                          Return True
+                      End Function)
     End Function
 
     Private Function fncCSV行() As String()
@@ -53,11 +52,10 @@ Public Class 抽出CSV試験
             (Function(f) {f.txtレポートFrom, f.txtレポートTo}, "1", "1", {"2002"})}
         For Each c In conditions
             Dim strOld As String() = Nothing
-            stepList.Add(Function()
-                             If fnc範囲() Is Nothing Then Return False
-                             strOld = c.Item1(fnc範囲()).Select(Function(t) t.Text).ToArray
-                             Return True
-                         End Function)
+            stepList.Add(fnc範囲で(Function(f)
+                                      strOld = c.Item1(f).Select(Function(t) t.Text).ToArray
+                                      Return True
+                                  End Function))
             stepList.Add(fnc範囲入力(c.Item1, c.Item2, c.Item3))
             stepList.Add(fncキー(8))
             stepList.Add(Function()

@@ -17,13 +17,12 @@ Public Class 範囲画面試験
                         Return True
                     End Function
         画面操作.Run(Function() New frmMT0208(),
-                 Function()
-                     If fnc範囲() Is Nothing Then Return False
-                     fnc範囲().mtxtFrom(intItem).Text = strFrom
-                     fnc範囲().mtxtTo(intItem).Text = strTo
-                     txt = If(blnTo, fnc範囲().mtxtTo(intItem), fnc範囲().mtxtFrom(intItem))
-                     Return txt.Focus()
-                 End Function,
+                 fnc範囲で(Function(f)
+                              f.mtxtFrom(intItem).Text = strFrom
+                              f.mtxtTo(intItem).Text = strTo
+                              txt = If(blnTo, f.mtxtTo(intItem), f.mtxtFrom(intItem))
+                              Return txt.Focus()
+                          End Function),
                  Function() fnc範囲().txt委託From.Focus(),
                  fnc状態,
                  Function()
@@ -39,11 +38,10 @@ Public Class 範囲画面試験
     Public Sub 誤りがあればF5はメッセージ17で出力しない()
         Dim blnPreview As Boolean
         画面操作.Run(Function() New frmMT0208(),
-                 Function()
-                     If fnc範囲() Is Nothing Then Return False
-                     fnc範囲().txt店舗From.Text = "abc"
-                     Return fnc範囲().txt店舗From.Focus()
-                 End Function,
+                 fnc範囲で(Function(f)
+                              f.txt店舗From.Text = "abc"
+                              Return f.txt店舗From.Focus()
+                          End Function),
                  fncキー(5),
                  Function()
                      blnPreview = 画面操作.fncForm(Of mFrmRptPrint)() IsNot Nothing
@@ -59,16 +57,15 @@ Public Class 範囲画面試験
         Dim lstOut As New List(Of Integer)
         Dim miKey As MethodInfo = GetType(Form).GetMethod("ProcessCmdKey", BindingFlags.NonPublic Or BindingFlags.Instance)
         画面操作.Run(Function() New frmMT0208(),
-                 Function()
-                     If fnc範囲() Is Nothing Then Return False
-                     AddHandler fnc範囲().Frmプリント範囲_Out, Sub(e) lstOut.Add(e)
-                     fnc範囲().CntFP.btnF(17).PerformClick()
-                     fnc範囲().CntFP.btnF(12).PerformClick()
-                     fnc範囲().subFkey_Press(12)
-                     miKey.Invoke(fnc範囲(), New Object() {New Message(), Keys.Shift Or Keys.F5})
-                     miKey.Invoke(fnc範囲(), New Object() {New Message(), Keys.F12})
-                     Return True
-                 End Function,
+                 fnc範囲で(Function(f)
+                              AddHandler f.Frmプリント範囲_Out, Sub(e) lstOut.Add(e)
+                              f.CntFP.btnF(17).PerformClick()
+                              f.CntFP.btnF(12).PerformClick()
+                              f.subFkey_Press(12)
+                              miKey.Invoke(f, New Object() {New Message(), Keys.Shift Or Keys.F5})
+                              miKey.Invoke(f, New Object() {New Message(), Keys.F12})
+                              Return True
+                          End Function),
                  AddressOf fnc終了)
         Assert.Equal({17, 17, 1}, lstOut)
     End Sub
@@ -113,11 +110,10 @@ Public Class 範囲画面試験
                      frm.btnOK.PerformClick()
                      Return True
                  End Function,
-                 Function()
-                     If fnc範囲() Is Nothing Then Return False
-                     strStore = fnc範囲().txt店舗From.Text & "～" & fnc範囲().txt店舗To.Text & "|" & fnc範囲().txt店舗From.Visible
-                     Return fnc終了()
-                 End Function)
+                 fnc範囲で(Function(f)
+                              strStore = f.txt店舗From.Text & "～" & f.txt店舗To.Text & "|" & f.txt店舗From.Visible
+                              Return fnc終了()
+                          End Function))
         Assert.Equal("2～2|False", strStore)
     End Sub
 
@@ -126,11 +122,10 @@ Public Class 範囲画面試験
         sub要素変更(mstr初期設定, "Xml処理店舗", Function(s) "2")
         Dim strStore As String = Nothing
         画面操作.Run(Function() New frmMT0208(),
-                 Function()
-                     If fnc範囲() Is Nothing Then Return False
-                     strStore = fnc範囲().txt店舗From.Text & "～" & fnc範囲().txt店舗To.Text & "|" & fnc範囲().txt店舗From.ReadOnly
-                     Return fnc終了()
-                 End Function)
+                 fnc範囲で(Function(f)
+                              strStore = f.txt店舗From.Text & "～" & f.txt店舗To.Text & "|" & f.txt店舗From.ReadOnly
+                              Return fnc終了()
+                          End Function))
         Assert.Equal("2～2|True", strStore)
     End Sub
 End Class

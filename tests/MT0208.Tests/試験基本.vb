@@ -55,13 +55,17 @@ Public MustInherit Class 試験基本
         Return 画面操作.fncForm(Of Frmプリント範囲.mFrmプリント範囲)()
     End Function
 
-    ''' <summary>A step that presses key intKey on the range screen (False until the screen is up).</summary>
+    ''' <summary>A step that waits for the range screen and then ends as fnc does on it.</summary>
+    Protected Shared Function fnc範囲で(ByVal fnc As Func(Of Frmプリント範囲.mFrmプリント範囲, Boolean)) As Func(Of Boolean)
+        Return Function() fnc範囲() IsNot Nothing AndAlso fnc(fnc範囲())
+    End Function
+
+    ''' <summary>A step that presses key intKey on the range screen.</summary>
     Protected Shared Function fncキー(ByVal intKey As Integer) As Func(Of Boolean)
-        Return Function()
-                   If fnc範囲() Is Nothing Then Return False
-                   fnc範囲().CntFP.btnF(intKey).PerformClick()
-                   Return True
-               End Function
+        Return fnc範囲で(Function(f)
+                          f.CntFP.btnF(intKey).PerformClick()
+                          Return True
+                      End Function)
     End Function
 
     ''' <summary>A step that presses F1 on the range screen, which ends the program.</summary>
