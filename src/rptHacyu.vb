@@ -442,39 +442,27 @@ Public Class rptHacyu
 
         ' mintLineCnt counts rows on the current page. mintLineGyo counts rows in the whole slip
         ' and does not restart on a page break, so a 20-line slip is numbered 1 to 20 across its
-        ' pages.
+        ' pages. Both restart in GroupFooter5_BeforePrint, at the end of each slip.
         mintLineCnt = mintLineCnt + 1
         mintLineGyo = mintLineGyo + 1
 
         Me.txtLINE.Value = mintLineGyo
 
-        ' Rows 1 to 8 on a page print without a break. The 9th sets NewPage.After and resets the
-        ' page count, so the next row opens a new page.
-        If mintLineCnt < mintMaxLine Then
+        ' Rows 1 to 9 on a page print without a break. The 10th sets NewPage.Before and counts as
+        ' the first row of the new page, so a slip that fills its last page keeps its footer there.
+        If mintLineCnt <= mintMaxLine Then
             ' NewPage is a section property that stays set, so it must go back to None on every
             ' row that should not break.
             Me.Detail.NewPage = NewPage.None
         Else
-            Me.Detail.NewPage = NewPage.After
-            mintLineCnt = 0
+            Me.Detail.NewPage = NewPage.Before
+            mintLineCnt = 1
         End If
 
         '1行目に備考
         If mintLineGyo = 1 Then
             Me.txtBIKO.Text = Me.txtMEMO.Text
         End If
-
-    End Sub
-
-    ''' <summary>
-    ''' The slip header prints before its rows, so both counters start from zero for each slip. This
-    ''' relies on NewPage.Before on GroupHeader5, so a slip never shares a page with the previous
-    ''' one.
-    ''' </summary>
-    Private Sub GroupHeader5_AfterPrint(ByVal sender As Object, ByVal e As System.EventArgs) Handles GroupHeader5.AfterPrint
-
-        mintLineCnt = 0
-        mintLineGyo = 0
 
     End Sub
 
@@ -490,7 +478,7 @@ Public Class rptHacyu
             Me.txtPageNum.Visible = False
             Me.lblHifun.Visible = False
         Else
-            Me.txtPageTotal.Visible = False
+            Me.txtPageTotal.Visible = True
             Me.txtPageNum.Visible = True
             Me.lblHifun.Visible = True
         End If
@@ -569,7 +557,14 @@ Public Class rptHacyu
 
     End Sub
 
+    ''' <summary>
+    ''' The slip footer prints once, after the slip's last row, so both counters start from zero
+    ''' for the next slip. The slip header can't reset them: it repeats on every page of the slip.
+    ''' </summary>
     Private Sub GroupFooter5_BeforePrint(ByVal sender As Object, ByVal e As System.EventArgs) Handles GroupFooter5.BeforePrint
+
+        mintLineCnt = 0
+        mintLineGyo = 0
 
     End Sub
 End Class

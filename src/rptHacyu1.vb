@@ -361,20 +361,20 @@ Public Class rptHacyu1
     Private Sub Detail_Format(ByVal sender As Object, ByVal e As System.EventArgs) Handles Detail.Format
         mintLineCnt = mintLineCnt + 1
         ' mintLineGyo is the row number printed in txtLINE. It keeps counting across page breaks
-        ' and is only reset when a slip header prints, so a 25-row slip shows 1 to 25.
+        ' and is only reset when the slip footer prints, so a 25-row slip shows 1 to 25.
         mintLineGyo = mintLineGyo + 1
 
         txtLINE.Value = mintLineGyo
 
-        ' A page holds mintMaxLine rows. The row that reaches the limit gets NewPage.After and the
-        ' count restarts, so with a limit of 20, rows 1 to 20 fill a page and row 21 opens the
-        ' next page as count 1. NewPage is set on every row because the setting stays on the
-        ' section.
-        If mintLineCnt < mintMaxLine Then
+        ' A page holds mintMaxLine rows. The row past the limit gets NewPage.Before and the count
+        ' restarts, so with a limit of 20, rows 1 to 20 fill a page and row 21 opens the next page
+        ' as count 1, and a slip of exactly 20 rows keeps its footer on its page. NewPage is set
+        ' on every row because the setting stays on the section.
+        If mintLineCnt <= mintMaxLine Then
             Detail.NewPage = NewPage.None
         Else
-            Detail.NewPage = NewPage.After
-            mintLineCnt = 0
+            Detail.NewPage = NewPage.Before
+            mintLineCnt = 1
         End If
 
         ' The slip memo is copied into the page footer remarks on the first row of each slip only,
@@ -382,13 +382,6 @@ Public Class rptHacyu1
         If mintLineGyo = 1 Then
             txtBIKO.Text = txtMEMO.Text
         End If
-    End Sub
-
-    Private Sub GroupHeader5_AfterPrint(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GroupHeader5.AfterPrint
-        ' Both counters restart at each slip header. GroupHeader5 breaks to a new page before each
-        ' slip, so the restart lines up with the top of a page.
-        mintLineCnt = 0
-        mintLineGyo = 0
     End Sub
 
     Private Sub GroupHeader5_BeforePrint(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GroupHeader5.BeforePrint
@@ -399,7 +392,7 @@ Public Class rptHacyu1
             txtPageNum.Visible = False
             lblHifun.Visible = False
         Else
-            txtPageTotal.Visible = False
+            txtPageTotal.Visible = True
             txtPageNum.Visible = True
             lblHifun.Visible = True
         End If
@@ -430,7 +423,11 @@ Public Class rptHacyu1
     End Sub
 
     Private Sub GroupFooter5_BeforePrint(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GroupFooter5.BeforePrint
-
+        ' Both counters restart after each slip. GroupHeader5 breaks to a new page before each
+        ' slip, so the restart lines up with the top of a page; it repeats on the slip's later
+        ' pages, so it can't restart them itself.
+        mintLineCnt = 0
+        mintLineGyo = 0
     End Sub
 
     Private Sub PageHeader_Format(ByVal sender As Object, ByVal e As System.EventArgs) Handles PageHeader.Format

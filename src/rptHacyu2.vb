@@ -325,11 +325,11 @@ Public Class rptHacyu2
     ''' </summary>
     Private mintMaxLine As Integer = 9 '１ページあたりの印刷行制限値
     ''' <summary>
-    ''' Lines printed on the current page. It is reset on each forced break and at each slip header.
+    ''' Lines printed on the current page. It is reset on each forced break and after each slip.
     ''' </summary>
     Private mintLineCnt As Integer = 0
     ''' <summary>
-    ''' Line number within the current slip. It is reset only at the slip header.
+    ''' Line number within the current slip. It is reset only after the slip's footer.
     ''' </summary>
     Private mintLineGyo As Integer = 0
 
@@ -473,15 +473,15 @@ Public Class rptHacyu2
         ' starts at 10, not 1.
         Me.txtLINE.Value = mintLineGyo
 
-        ' NewPage stays set on the Detail section once assigned, so every line below the limit has
+        ' NewPage stays set on the Detail section once assigned, so every line up to the limit has
         ' to set it back to None. Without that, each line after the first break would also break.
-        If mintLineCnt < mintMaxLine Then
+        If mintLineCnt <= mintMaxLine Then
             Detail.NewPage = DataDynamics.ActiveReports.NewPage.None
         Else
-            Detail.NewPage = DataDynamics.ActiveReports.NewPage.After
-            ' The page counter restarts here, in the same call that requests the break, so the
-            ' next line counts as 1 on the new page.
-            mintLineCnt = 0
+            ' The line past the limit opens the new page and counts as 1 on it, so a slip that
+            ' fills its last page keeps its footer on that page.
+            Detail.NewPage = DataDynamics.ActiveReports.NewPage.Before
+            mintLineCnt = 1
         End If
         ' The memo is copied into the page footer remark only on the first line of each slip. The
         ' footer keeps that text on the slip's later pages until the next slip's first line
@@ -492,18 +492,8 @@ Public Class rptHacyu2
     End Sub
 
     ''' <summary>
-    ''' Both counters go to 0, not 1, because Detail_Format increments before use, so the first line
-    ''' of the slip prints as 1.
-    ''' </summary>
-    Private Sub GroupHeader5_AfterPrint(ByVal sender As Object, ByVal e As EventArgs) Handles GroupHeader5.AfterPrint
-        '行番号カウンタを１に
-        mintLineCnt = 0
-        mintLineGyo = 0
-    End Sub
-
-    ''' <summary>
-    ''' A single-page slip shows no page number at all. A multi-page slip shows only the running
-    ''' page number and lblHifun, and the total stays hidden in both cases.
+    ''' A single-page slip shows no page number at all. A multi-page slip shows the running page
+    ''' number, lblHifun and the total.
     ''' </summary>
     Private Sub GroupHeader5_BeforePrint(ByVal sender As Object, ByVal e As EventArgs) Handles GroupHeader5.BeforePrint
 
@@ -513,7 +503,7 @@ Public Class rptHacyu2
             Me.txtPageNum.Visible = False
             Me.lblHifun.Visible = False
         Else
-            Me.txtPageTotal.Visible = False
+            Me.txtPageTotal.Visible = True
             Me.txtPageNum.Visible = True
             Me.lblHifun.Visible = True
         End If
@@ -573,7 +563,13 @@ Public Class rptHacyu2
 
     End Sub
 
+    ''' <summary>
+    ''' Both counters go to 0, not 1, because Detail_Format increments before use, so the first line
+    ''' of the next slip prints as 1. The slip header repeats on every page, so it can't reset them.
+    ''' </summary>
     Private Sub GroupFooter5_BeforePrint(ByVal sender As Object, ByVal e As EventArgs) Handles GroupFooter5.BeforePrint
-
+        '行番号カウンタを１に
+        mintLineCnt = 0
+        mintLineGyo = 0
     End Sub
 End Class

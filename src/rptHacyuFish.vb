@@ -355,12 +355,14 @@ Public Class rptHacyuFish
         mintLineGyo = mintLineGyo + 1
         txtLINE.Value = mintLineGyo
 
-        ' NewPage stays set on the section, so every line below the limit puts it back to None.
-        If mintLineCnt < mintMaxLine Then
+        ' NewPage stays set on the section, so every line up to the limit puts it back to None. The
+        ' line past it opens the next page and counts as its first, so a full last page keeps the
+        ' slip's footer.
+        If mintLineCnt <= mintMaxLine Then
             Detail.NewPage = NewPage.None
         Else
-            Detail.NewPage = NewPage.After
-            mintLineCnt = 0
+            Detail.NewPage = NewPage.Before
+            mintLineCnt = 1
         End If
 
         '1行目に備考
@@ -369,21 +371,21 @@ Public Class rptHacyuFish
         End If
     End Sub
 
-    ''' <summary>Both counters restart at each slip header.</summary>
-    Private Sub GroupHeader5_AfterPrint(ByVal sender As Object, ByVal e As System.EventArgs) Handles GroupHeader5.AfterPrint
+    ''' <summary>Both counters restart after each slip; the slip header repeats on every page.</summary>
+    Private Sub GroupFooter5_BeforePrint(ByVal sender As Object, ByVal e As System.EventArgs) Handles GroupFooter5.BeforePrint
         mintLineCnt = 0
         mintLineGyo = 0
     End Sub
 
     Private Sub GroupHeader5_BeforePrint(ByVal sender As Object, ByVal e As System.EventArgs) Handles GroupHeader5.BeforePrint
 
-        ' A one-page slip shows no page number; a longer one shows the page within the slip.
+        ' A one-page slip shows no page number; a longer one shows the page within the slip and the total.
         If 2 > CInt(Me.txtPageTotal.Text) Then
             Me.txtPageTotal.Visible = False
             Me.txtPageNum.Visible = False
             Me.lblHifun.Visible = False
         Else
-            Me.txtPageTotal.Visible = False
+            Me.txtPageTotal.Visible = True
             Me.txtPageNum.Visible = True
             Me.lblHifun.Visible = True
         End If

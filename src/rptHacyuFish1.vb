@@ -6,18 +6,18 @@ Public Class rptHacyuFish1
     Inherits ActiveReport
 
     ''' <summary>
-    ''' Rows allowed on one page of a slip. Detail_Format forces a page break after this many
-    ''' rows, so a slip with 50 rows prints as 22, 22 and 6.
+    ''' Rows allowed on one page of a slip. Detail_Format forces a page break before the row past
+    ''' this many, so a slip with 50 rows prints as 22, 22 and 6.
     ''' </summary>
     Private mintMaxLine As Integer = 22
     ''' <summary>
-    ''' Rows printed on the current page. It goes back to 0 when a forced page break is set and
-    ''' when the slip header prints.
+    ''' Rows printed on the current page. It goes back to 1 when a forced page break is set and to
+    ''' 0 when the slip footer prints.
     ''' </summary>
     Private mintLineCnt As Integer = 0
     ''' <summary>
     ''' Row number printed in txtLINE. It is not reset by the forced page break, only when the
-    ''' slip header prints.
+    ''' slip footer prints.
     ''' </summary>
     Private mintLineGyo As Integer = 0
 
@@ -313,14 +313,15 @@ Public Class rptHacyuFish1
         mintLineCnt += 1
         mintLineGyo += 1
         Me.txtLINE.Value = mintLineGyo
-        ' On the 22nd row the break is set to come after this row, and the page count starts
-        ' over. Earlier rows clear any break left over from before, because NewPage is one
-        ' setting shared by every Detail row.
-        If mintLineCnt < mintMaxLine Then
+        ' On the 23rd row the break is set to come before this row, and the page count starts
+        ' over with it, so a slip of exactly 22 rows keeps its footer on its page. Other rows
+        ' clear any break left over from before, because NewPage is one setting shared by every
+        ' Detail row.
+        If mintLineCnt <= mintMaxLine Then
             Me.Detail.NewPage = NewPage.None
         Else
-            Me.Detail.NewPage = NewPage.After
-            mintLineCnt = 0
+            Me.Detail.NewPage = NewPage.Before
+            mintLineCnt = 1
         End If
         ' Only the first row of a slip copies the memo into the page footer remarks. The text
         ' stays in place on the slip's later pages until the next slip's first row replaces
@@ -330,24 +331,15 @@ Public Class rptHacyuFish1
         End If
     End Sub
 
-    Private Sub GroupHeader5_AfterPrint(ByVal sender As Object, ByVal e As System.EventArgs) Handles GroupHeader5.AfterPrint
-        ' Both counters restart whenever the slip header prints. Row numbering and the 22-row
-        ' limit therefore count from this header.
-        mintLineCnt = 0
-        mintLineGyo = 0
-    End Sub
-
     Private Sub GroupHeader5_BeforePrint(ByVal sender As Object, ByVal e As System.EventArgs) Handles GroupHeader5.BeforePrint
         ' The page total is read back from its text to an Integer. A slip that fits on one
-        ' page shows no page number or separator.
+        ' page shows no page number, separator or total.
         If CType(Me.txtPageTotal.Text, Integer) < 2 Then
             txtPageTotal.Visible = False
             txtPageNum.Visible = False
             lblHifun.Visible = False
         Else
-            ' txtPageTotal stays hidden in both branches. Only txtPageNum and lblHifun are
-            ' shown for slips of two or more pages.
-            txtPageTotal.Visible = False
+            txtPageTotal.Visible = True
             txtPageNum.Visible = True
             lblHifun.Visible = True
         End If
@@ -384,7 +376,10 @@ Public Class rptHacyuFish1
     End Sub
 
     Private Sub GroupFooter5_BeforePrint(ByVal sender As Object, ByVal e As System.EventArgs) Handles GroupFooter5.BeforePrint
-
+        ' Both counters restart once the slip ends. The slip header repeats on each of its pages,
+        ' so row numbering and the 22-row limit can't restart there.
+        mintLineCnt = 0
+        mintLineGyo = 0
     End Sub
 
     Private Sub PageHeader_Format(ByVal sender As Object, ByVal e As System.EventArgs) Handles PageHeader.Format

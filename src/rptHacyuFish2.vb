@@ -16,8 +16,8 @@ Public Class rptHacyuFish2
     ''' </summary>
     Dim mintMaxLine As Integer = 20
     ''' <summary>
-    ''' Lines placed on the current page so far. It goes back to 0 after a forced page break and at
-    ''' each new slip.
+    ''' Lines placed on the current page so far. It goes back to 1 with a forced page break and to 0
+    ''' after each slip.
     ''' </summary>
     Dim mintLineCnt As Integer = 0
     ''' <summary>
@@ -405,18 +405,18 @@ Public Class rptHacyuFish2
 
     Private Sub Detail_Format(ByVal sender As Object, ByVal e As System.EventArgs) Handles Detail.Format
         ' Both counters are raised before the break test, so the line that reaches mintMaxLine is
-        ' still printed on the current page.
+        ' still printed on the current page, and the next one opens a new page.
         mintLineCnt = mintLineCnt + 1
         mintLineGyo = mintLineGyo + 1
         txtLINE.Value = mintLineGyo
 
         ' NewPage is a property of the shared Detail section. It must be set back to None on every
         ' other line, or the break from the last full page would repeat after every line.
-        If mintLineCnt < mintMaxLine Then
+        If mintLineCnt <= mintMaxLine Then
             Detail.NewPage = DataDynamics.ActiveReports.NewPage.None
         Else
-            Detail.NewPage = DataDynamics.ActiveReports.NewPage.After
-            mintLineCnt = 0
+            Detail.NewPage = DataDynamics.ActiveReports.NewPage.Before
+            mintLineCnt = 1
         End If
 
         ' The slip memo is copied into the page footer remarks only once per slip, on its first
@@ -424,13 +424,6 @@ Public Class rptHacyuFish2
         If mintLineGyo = 1 Then
             txtBIKO.Text = txtMEMO.Text
         End If
-    End Sub
-
-    Private Sub GroupHeader5_AfterPrint(ByVal sender As Object, ByVal e As System.EventArgs) Handles GroupHeader5.AfterPrint
-        ' The counters restart for each slip, so line numbers begin at 1 and the first page of the
-        ' slip gets a full mintMaxLine lines.
-        mintLineCnt = 0
-        mintLineGyo = 0
     End Sub
 
     Private Sub GroupHeader5_BeforePrint(ByVal sender As Object, ByVal e As System.EventArgs) Handles GroupHeader5.BeforePrint
@@ -444,8 +437,8 @@ Public Class rptHacyuFish2
             Me.txtPageNum.Visible = False
             Me.lblHifun.Visible = False
         Else
-            ' For slips of two or more pages, only the current page number and lblHifun are shown.
-            Me.txtPageTotal.Visible = False
+            ' For slips of two or more pages, the current page number, lblHifun and the total are shown.
+            Me.txtPageTotal.Visible = True
             Me.txtPageNum.Visible = True
             Me.lblHifun.Visible = True
         End If
@@ -488,7 +481,11 @@ Public Class rptHacyuFish2
     End Sub
 
     Private Sub GroupFooter5_BeforePrint(ByVal sender As Object, ByVal e As System.EventArgs) Handles GroupFooter5.BeforePrint
-
+        ' The counters restart after each slip, so the next slip's line numbers begin at 1 and its
+        ' first page gets a full mintMaxLine lines. The slip header repeats on each page of a slip,
+        ' so it can't restart them.
+        mintLineCnt = 0
+        mintLineGyo = 0
     End Sub
 
     Private Sub PageHeader_Format(ByVal sender As Object, ByVal e As System.EventArgs) Handles PageHeader.Format

@@ -237,6 +237,8 @@ Namespace DataDynamics.ActiveReports
             If intLevel >= 0 Then mintFirst(intLevel) = mlstPages.Count - 1
             Bind(sec)
             sec.Raise(0)
+            ' A Detail whose Format event asks for NewPage.Before starts a page here.
+            If TypeOf sec Is Detail AndAlso sec.NewPage = NewPage.Before AndAlso mblnUsed Then NewPageWithRepeats()
             sec.Raise(1)
             If sec.Height > 0 Then Place(sec) : mblnUsed = True
             sec.Raise(2)
@@ -272,8 +274,8 @@ Namespace DataDynamics.ActiveReports
         End Sub
 
         ''' <summary>
-        ''' Next page. The headers of the open groups with a RepeatStyle are placed again at its top as
-        ''' they last printed, without events; only their page counts are brought up to date.
+        ''' Next page. The headers of the open groups with a RepeatStyle print again at its top as they
+        ''' last printed, with their events; only their page counts are brought up to date.
         ''' </summary>
         Private Sub NewPageWithRepeats()
             ClosePage()
@@ -284,7 +286,9 @@ Namespace DataDynamics.ActiveReports
                     For Each t In h.Controls.OfType(Of TextBox)().Where(Function(x) x.SummaryType = SummaryType.PageCount)
                         t.Value = PageCount(t)
                     Next
+                    h.Raise(0) : h.Raise(1)
                     Place(h)
+                    h.Raise(2)
                 End If
             Next
             mblnPending = False

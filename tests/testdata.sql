@@ -19,6 +19,6 @@ INSERT INTO hacyu (kaisya, denp, gyo, s_date, tenpo, kubn, siire, ndate, tanto, 
  (1, 1002, 1, 20261202, 1, 0, 20, 20261206, 2, 200, 2, 4909876543210, 4, 300, 250, 324, 270, 1, '冷凍', 'B-1', '', ''),
  (1, 2002, 1, 20261203, 2, 1, 20, 20261210, 2, 200, 2, 4909876543210, 1, 300, 250, 324, 270, 1, '特売分', '', '', ''),
  (2, 1001, 1, 20261201, 1, 0, 10, 20261205, 1, 100, 1, 4901234567890, 9, 1, 1, 1, 1, 1, '', '', '', '');
--- Slip 2001: store 2, supplier 10, twenty lines.
+-- Slip 2001: store 2, supplier 10, eighteen lines: two full pages of the nine-line layout.
 INSERT INTO hacyu (kaisya, denp, gyo, s_date, tenpo, kubn, siire, ndate, tanto, maker, bumon, jan, kosu, ukin, dkin, ukins, dkins, taxkubn)
- SELECT 1, 2001, g, 20261204, 2, 0, 10, 20261208, 1, 100, 1, 4901234567891, g, 150, 100, 162, 108, 1 FROM generate_series(1, 20) g;
+ SELECT 1, 2001, g, 20261204, 2, 0, 10, 20261208, 1, 100, 1, 4901234567891, g, 150, 100, 162, 108, 1 FROM generate_series(1, 18) g;

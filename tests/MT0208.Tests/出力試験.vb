@@ -41,7 +41,7 @@ Public Class 出力試験
         Dim objCommDB = fncCommDB(strFile)
         画面操作.Run(Function() New frmMT0208(objCommDB), fncキー(7), AddressOf fnc終了)
         Dim strText As String = fncPDF文字(strFile)
-        Assert.All({"発 注 伝 票", "1001", "2002", "丸一食品", "山田水産", "チョコレート", "210"}, Sub(s) Assert.Contains(s, strText))
+        Assert.All({"発 注 伝 票", "1001", "2002", "丸一食品", "山田水産", "チョコレート", "171"}, Sub(s) Assert.Contains(s, strText))
     End Sub
 
     <Fact>

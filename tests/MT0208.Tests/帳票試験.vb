@@ -38,11 +38,11 @@ Public Class 帳票試験
     Public Sub 通常伝票は9行で改ページし行番号と頁は伝票ごと()
         sub画面定義変更("Xmlタイトル", 10, "0000")
         Dim lstPage = fncF5()
-        Assert.Equal({"1001", "1002", "2001", "2001", "2001", "2002"}, lstPage.Select(Function(p) fnc項目(p, "txtDENP").Single))
+        Assert.Equal({"1001", "1002", "2001", "2001", "2002"}, lstPage.Select(Function(p) fnc項目(p, "txtDENP").Single))
         Dim lst2001 = lstPage.Where(Function(p) fnc項目(p, "txtDENP").Single = "2001").ToList
-        Assert.Equal({"1 2 3 4 5 6 7 8 9", "10 11 12 13 14 15 16 17 18", "19 20"}, lst2001.Select(Function(p) String.Join(" ", fnc項目(p, "txtLINE"))))
-        Assert.Equal({"1", "2", "3"}, lst2001.Select(Function(p) fnc項目(p, "txtPageNum").Single))
-        Assert.Equal({"210"}, fnc項目(lst2001(2), "txtTKOSU"))
+        Assert.Equal({"1 2 3 4 5 6 7 8 9", "10 11 12 13 14 15 16 17 18"}, lst2001.Select(Function(p) String.Join(" ", fnc項目(p, "txtLINE"))))
+        Assert.Equal({"1-2", "2-2"}, lst2001.Select(Function(p) String.Concat({"txtPageNum", "lblHifun", "txtPageTotal"}.SelectMany(Function(n) fnc項目(p, n)))))
+        Assert.Equal({"171"}, fnc項目(lst2001(1), "txtTKOSU"))
         Assert.Empty(fnc項目(lstPage(0), "txtPageNum"))
         Assert.Equal({"本店", "丸一食品", "チョコレート", "クッキー", "東京都千代田区本町1-1"},
                      {"txtTENPO_NM", "txtSIIRE_NM", "txtJAN_NM", "lblAddress1"}.SelectMany(Function(n) fnc項目(lstPage(0), n)))
@@ -52,7 +52,7 @@ Public Class 帳票試験
     <InlineData("1", "0001", 4, "Label4", "Label6")>
     <InlineData("1", "0003", 4, "Label6", "Label4")>
     <InlineData("1", "0004", 4, "txtMAKER_NM", "txtTANTO_NM")>
-    <InlineData("0", "0000", 6, "txtBUMON_NM", "txtMAKER_NM")>
+    <InlineData("0", "0000", 5, "txtBUMON_NM", "txtMAKER_NM")>
     <InlineData("0", "0001", 4, "txtHINBAN", "txtBUMON_NM")>
     Public Sub 帳票はMATEとNoteで選ばれる(ByVal strMATE As String, ByVal strNote As String, ByVal intPages As Integer, ByVal strItem As String, ByVal strNotItem As String)
         sub要素変更(mstr初期設定, "XmlMATE", Function(s) strMATE)
