@@ -1,4 +1,4 @@
-''' <summary>Issue 3: clsCommDB's messages, document number, CSV lines and save dialog.</summary>
+''' <summary>clsCommDB's messages, document number, CSV lines and save dialog.</summary>
 Public Class 共通DB試験
     Inherits 試験基本
 

@@ -1,4 +1,4 @@
-''' <summary>Issue 7: F6 即印字 to the printer the definition names; issue 8: F7 ＰＤＦ to the chosen file.</summary>
+''' <summary>F6 即印字 to the printer the definition names; F7 ＰＤＦ to the chosen file.</summary>
 Public Class 出力試験
     Inherits 試験基本
 

@@ -1,6 +1,6 @@
 Imports DataDynamics.ActiveReports.Document
 
-''' <summary>Issue 6: F5 表示 through the six layouts, their pages, and what they hide or add.</summary>
+''' <summary>F5 表示 through the six layouts, their pages, and what they hide or add.</summary>
 Public Class 帳票試験
     Inherits 試験基本
 

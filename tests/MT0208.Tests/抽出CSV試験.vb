@@ -1,4 +1,4 @@
-''' <summary>Issue 5: the extraction from the range screen's conditions, the name lookups and F8 ＣＳＶ.</summary>
+''' <summary>The extraction from the range screen's conditions, the name lookups and F8 ＣＳＶ.</summary>
 Public Class 抽出CSV試験
     Inherits 試験基本
 

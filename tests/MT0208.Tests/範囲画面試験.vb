@@ -1,6 +1,6 @@
 Imports System.Reflection
 
-''' <summary>Issue 4: the range screen's entry checks and keys; issue 9: F1 saves and the menu's connection stays open.</summary>
+''' <summary>The range screen's entry checks and keys; F1 saves and the menu's connection stays open.</summary>
 Public Class 範囲画面試験
     Inherits 試験基本
 

@@ -1,4 +1,4 @@
-''' <summary>Issue 2: the standalone start and the screen definition file.</summary>
+''' <summary>The standalone start and the screen definition file.</summary>
 Public Class 起動試験
     Inherits 試験基本
 
