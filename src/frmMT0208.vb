@@ -445,24 +445,21 @@ Public Class frmMT0208
         gudtチェックボックス項目Data(intJ).mintchkNm4_Y = CInt(strData(21))
         gudtチェックボックス項目Data(intJ).mstrchkNm4 = CStr(strData(22)).Trim
         gudtチェックボックス項目Data(intJ).mblnchkNm5Flag = CBool(strData(23))
-        ' From box 5 on, the field indexes are written with the item constants only for their
-        ' numbers. C_クラスT is 24, C_委託F 25, C_委託T 26, and so on up to C_季節T at 38. Renumbering
-        ' those constants would shift every later box field.
-        gudtチェックボックス項目Data(intJ).mintchkNm5_X = CInt(strData(C_クラスT))
-        gudtチェックボックス項目Data(intJ).mintchkNm5_Y = CInt(strData(C_委託F))
-        gudtチェックボックス項目Data(intJ).mstrchkNm5 = CStr(strData(C_委託T)).Trim
-        gudtチェックボックス項目Data(intJ).mblnchkNm6Flag = CBool(strData(C_レポートF))
-        gudtチェックボックス項目Data(intJ).mintchkNm6_X = CInt(strData(C_レポートT))
-        gudtチェックボックス項目Data(intJ).mintchkNm6_Y = CInt(strData(C_レジF))
-        gudtチェックボックス項目Data(intJ).mstrchkNm6 = CStr(strData(C_レジT)).Trim
-        gudtチェックボックス項目Data(intJ).mblnchkNm7Flag = CBool(strData(C_品番F))
-        gudtチェックボックス項目Data(intJ).mintchkNm7_X = CInt(strData(C_品番T))
-        gudtチェックボックス項目Data(intJ).mintchkNm7_Y = CInt(strData(C_カラーF))
-        gudtチェックボックス項目Data(intJ).mstrchkNm7 = CStr(strData(C_カラーT)).Trim
-        gudtチェックボックス項目Data(intJ).mblnchkNm8Flag = CBool(strData(C_サイズF))
-        gudtチェックボックス項目Data(intJ).mintchkNm8_X = CInt(strData(C_サイズT))
-        gudtチェックボックス項目Data(intJ).mintchkNm8_Y = CInt(strData(C_季節F))
-        gudtチェックボックス項目Data(intJ).mstrchkNm8 = CStr(strData(C_季節T)).Trim
+        gudtチェックボックス項目Data(intJ).mintchkNm5_X = CInt(strData(24))
+        gudtチェックボックス項目Data(intJ).mintchkNm5_Y = CInt(strData(25))
+        gudtチェックボックス項目Data(intJ).mstrchkNm5 = CStr(strData(26)).Trim
+        gudtチェックボックス項目Data(intJ).mblnchkNm6Flag = CBool(strData(27))
+        gudtチェックボックス項目Data(intJ).mintchkNm6_X = CInt(strData(28))
+        gudtチェックボックス項目Data(intJ).mintchkNm6_Y = CInt(strData(29))
+        gudtチェックボックス項目Data(intJ).mstrchkNm6 = CStr(strData(30)).Trim
+        gudtチェックボックス項目Data(intJ).mblnchkNm7Flag = CBool(strData(31))
+        gudtチェックボックス項目Data(intJ).mintchkNm7_X = CInt(strData(32))
+        gudtチェックボックス項目Data(intJ).mintchkNm7_Y = CInt(strData(33))
+        gudtチェックボックス項目Data(intJ).mstrchkNm7 = CStr(strData(34)).Trim
+        gudtチェックボックス項目Data(intJ).mblnchkNm8Flag = CBool(strData(35))
+        gudtチェックボックス項目Data(intJ).mintchkNm8_X = CInt(strData(36))
+        gudtチェックボックス項目Data(intJ).mintchkNm8_Y = CInt(strData(37))
+        gudtチェックボックス項目Data(intJ).mstrchkNm8 = CStr(strData(38)).Trim
 
     End Sub
 
@@ -497,21 +494,21 @@ Public Class frmMT0208
         gudtラジオボックス項目Data(intJ).mintchkNm4_Y = CInt(strData(21))
         gudtラジオボックス項目Data(intJ).mstrchkNm4 = CStr(strData(22)).Trim
         gudtラジオボックス項目Data(intJ).mblnchkNm5Flag = CBool(strData(23))
-        gudtラジオボックス項目Data(intJ).mintchkNm5_X = CInt(strData(C_クラスT))
-        gudtラジオボックス項目Data(intJ).mintchkNm5_Y = CInt(strData(C_委託F))
-        gudtラジオボックス項目Data(intJ).mstrchkNm5 = CStr(strData(C_委託T)).Trim
-        gudtラジオボックス項目Data(intJ).mblnchkNm6Flag = CBool(strData(C_レポートF))
-        gudtラジオボックス項目Data(intJ).mintchkNm6_X = CInt(strData(C_レポートT))
-        gudtラジオボックス項目Data(intJ).mintchkNm6_Y = CInt(strData(C_レジF))
-        gudtラジオボックス項目Data(intJ).mstrchkNm6 = CStr(strData(C_レジT)).Trim
-        gudtラジオボックス項目Data(intJ).mblnchkNm7Flag = CBool(strData(C_品番F))
-        gudtラジオボックス項目Data(intJ).mintchkNm7_X = CInt(strData(C_品番T))
-        gudtラジオボックス項目Data(intJ).mintchkNm7_Y = CInt(strData(C_カラーF))
-        gudtラジオボックス項目Data(intJ).mstrchkNm7 = CStr(strData(C_カラーT)).Trim
-        gudtラジオボックス項目Data(intJ).mblnchkNm8Flag = CBool(strData(C_サイズF))
-        gudtラジオボックス項目Data(intJ).mintchkNm8_X = CInt(strData(C_サイズT))
-        gudtラジオボックス項目Data(intJ).mintchkNm8_Y = CInt(strData(C_季節F))
-        gudtラジオボックス項目Data(intJ).mstrchkNm8 = CStr(strData(C_季節T)).Trim
+        gudtラジオボックス項目Data(intJ).mintchkNm5_X = CInt(strData(24))
+        gudtラジオボックス項目Data(intJ).mintchkNm5_Y = CInt(strData(25))
+        gudtラジオボックス項目Data(intJ).mstrchkNm5 = CStr(strData(26)).Trim
+        gudtラジオボックス項目Data(intJ).mblnchkNm6Flag = CBool(strData(27))
+        gudtラジオボックス項目Data(intJ).mintchkNm6_X = CInt(strData(28))
+        gudtラジオボックス項目Data(intJ).mintchkNm6_Y = CInt(strData(29))
+        gudtラジオボックス項目Data(intJ).mstrchkNm6 = CStr(strData(30)).Trim
+        gudtラジオボックス項目Data(intJ).mblnchkNm7Flag = CBool(strData(31))
+        gudtラジオボックス項目Data(intJ).mintchkNm7_X = CInt(strData(32))
+        gudtラジオボックス項目Data(intJ).mintchkNm7_Y = CInt(strData(33))
+        gudtラジオボックス項目Data(intJ).mstrchkNm7 = CStr(strData(34)).Trim
+        gudtラジオボックス項目Data(intJ).mblnchkNm8Flag = CBool(strData(35))
+        gudtラジオボックス項目Data(intJ).mintchkNm8_X = CInt(strData(36))
+        gudtラジオボックス項目Data(intJ).mintchkNm8_Y = CInt(strData(37))
+        gudtラジオボックス項目Data(intJ).mstrchkNm8 = CStr(strData(38)).Trim
 
     End Sub
 
@@ -607,15 +604,14 @@ Public Class frmMT0208
         gudt帳票ヘッダー項目Data(intJ).mstrHeaderNm21 = strData(21)
         gudt帳票ヘッダー項目Data(intJ).mstrHeaderNm22 = strData(22)
         gudt帳票ヘッダー項目Data(intJ).mstrHeaderNm23 = strData(23)
-        ' Indexes 24 to 30 are given through item constants for their numbers alone. The record
-        ' therefore needs at least 31 fields; a shorter record throws.
-        gudt帳票ヘッダー項目Data(intJ).mstrHeaderNm24 = strData(C_クラスT)
-        gudt帳票ヘッダー項目Data(intJ).mstrHeaderNm25 = strData(C_委託F)
-        gudt帳票ヘッダー項目Data(intJ).mstrHeaderNm26 = strData(C_委託T)
-        gudt帳票ヘッダー項目Data(intJ).mstrHeaderNm27 = strData(C_レポートF)
-        gudt帳票ヘッダー項目Data(intJ).mstrHeaderNm28 = strData(C_レポートT)
-        gudt帳票ヘッダー項目Data(intJ).mstrHeaderNm29 = strData(C_レジF)
-        gudt帳票ヘッダー項目Data(intJ).mstrHeaderNm30 = strData(C_レジT)
+        ' The record needs at least 31 fields; a shorter record throws.
+        gudt帳票ヘッダー項目Data(intJ).mstrHeaderNm24 = strData(24)
+        gudt帳票ヘッダー項目Data(intJ).mstrHeaderNm25 = strData(25)
+        gudt帳票ヘッダー項目Data(intJ).mstrHeaderNm26 = strData(26)
+        gudt帳票ヘッダー項目Data(intJ).mstrHeaderNm27 = strData(27)
+        gudt帳票ヘッダー項目Data(intJ).mstrHeaderNm28 = strData(28)
+        gudt帳票ヘッダー項目Data(intJ).mstrHeaderNm29 = strData(29)
+        gudt帳票ヘッダー項目Data(intJ).mstrHeaderNm30 = strData(30)
 
     End Sub
 
@@ -724,9 +720,7 @@ Public Class frmMT0208
                     If fnc実行条件チェック() = True Then
                         If Fncデータ取得実行() = True Then
                             With gobjCommDB
-                                ' C_クラスT is used only for its value, message 24; the later calls
-                                ' likewise use 25, 26, 27, 28 and 29 through item constants.
-                                If .FncGET_MSG(C_クラスT, C_クラスT) = True Then gFrmプリント範囲.CntFP.mcntFPstrMsg = .mstrMsg_1
+                                If .FncGET_MSG(24, 24) = True Then gFrmプリント範囲.CntFP.mcntFPstrMsg = .mstrMsg_1
                             End With
                             .CntFP.cntsubFP_Disp(5)
                             CType(.CntFP, Control).Refresh()
@@ -742,7 +736,7 @@ Public Class frmMT0208
                                 .psbログ出力("mFrmRptPrint," & Replace(Replace(gHeaderTitle, "　", ""), " ", "") & "即印字 " & ",文書管理連番 :" & Format(gobjCommDB.mintPrintSEQ_999, "00000000") & ",担当者 : " & Format(glngIni担当者, "####0"))
                             End With
                             With gobjCommDB
-                                If .FncGET_MSG(C_委託F, C_委託F) = True Then gFrmプリント範囲.CntFP.mcntFPstrMsg = .mstrMsg_1
+                                If .FncGET_MSG(25, 25) = True Then gFrmプリント範囲.CntFP.mcntFPstrMsg = .mstrMsg_1
                             End With
                             .CntFP.cntsubFP_Disp(5)
                         End If
@@ -752,7 +746,7 @@ Public Class frmMT0208
                     If fnc実行条件チェック() = True Then
                         If Fncデータ取得実行() = True Then
                             With gobjCommDB
-                                If .FncGET_MSG(C_レポートT, C_レポートT) = True Then gFrmプリント範囲.CntFP.mcntFPstrMsg = .mstrMsg_1
+                                If .FncGET_MSG(28, 28) = True Then gFrmプリント範囲.CntFP.mcntFPstrMsg = .mstrMsg_1
                             End With
                             .CntFP.cntsubFP_Disp(5)
                             CType(.CntFP, Control).Refresh()
@@ -1213,8 +1207,8 @@ Public Class frmMT0208
             .CntFP.mcntFPcolBColor(C_F設定) = System.Drawing.Color.LightGray
             .CntFP.mcntFPcolFColor(C_F設定) = System.Drawing.Color.Black
 
-            ' Copies the enabled flags of keys 1 to 24; the loop end is the value of C_クラスT.
-            For intL = C_F終了 To C_クラスT
+            ' Copies the enabled flags of keys 1 to 24.
+            For intL = 1 To 24
                 .Fkey(intL) = .CntFP.mcntFPintF_FUNC(intL)
             Next
             .CntFP.cntsubFP_Disp(1)
@@ -1269,7 +1263,7 @@ Public Class frmMT0208
         Dim wstrFile_Name As String
         Dim wintFile_SW As Integer
         With gobjCommDB
-            If .FncGET_MSG(C_委託T, C_委託T) = True Then gFrmプリント範囲.CntFP.mcntFPstrMsg = .mstrMsg_1 '[  ][OK]
+            If .FncGET_MSG(26, 26) = True Then gFrmプリント範囲.CntFP.mcntFPstrMsg = .mstrMsg_1 '[  ][OK]
         End With
         gFrmプリント範囲.CntFP.cntsubFP_Disp(5)
         gobjCommDB.mstrCSV_Write_Title = Replace(Replace(gHeaderTitle, "　", ""), " ", "") & "ＣＳＶ書出し"
@@ -1292,7 +1286,7 @@ Public Class frmMT0208
             If fncCSV_Write_Head() = True Then
                 If fncCSV_Write_Item() = True Then
                     With gobjCommDB
-                        If .FncGET_MSG(C_レポートF, C_レポートF) = True Then gFrmプリント範囲.CntFP.mcntFPstrMsg = .mstrMsg_1 '[  ][OK]
+                        If .FncGET_MSG(27, 27) = True Then gFrmプリント範囲.CntFP.mcntFPstrMsg = .mstrMsg_1 '[  ][OK]
                     End With
                     gFrmプリント範囲.CntFP.cntsubFP_Disp(5)
                     ' The folder is remembered only after every line is written, and FormClosed
@@ -1489,8 +1483,7 @@ Public Class frmMT0208
 
             .gintBaraType = 0
 
-            ' Table selector 33, taken from the value of C_カラーF.
-            .gintTABLE = C_カラーF
+            .gintTABLE = Frmモニター明細.mFrmモニター明細.C_発注明細
             .gblnGeT明細 = True
             .gblnGet合計 = False
             .gblnFrmDisp = True
@@ -1814,7 +1807,7 @@ Public Class frmMT0208
         Dim wintFile_SW As Integer = gobjCommDB.mintCSV_Write_Status
         If wintFile_SW = 0 Then
             With gobjCommDB
-                If .FncGET_MSG(C_レジF, C_レジF) = True Then gFrmプリント範囲.CntFP.mcntFPstrMsg = .mstrMsg_1 '[  ][OK]
+                If .FncGET_MSG(29, 29) = True Then gFrmプリント範囲.CntFP.mcntFPstrMsg = .mstrMsg_1 '[  ][OK]
             End With
             gFrmプリント範囲.CntFP.cntsubFP_Disp(5)
         ElseIf wintFile_SW = 1 Then
