@@ -419,47 +419,46 @@ Public Class frmMT0208
     ''' indexing throws.
     ''' </summary>
     Private Sub subチェックボックス定義変換処理(ByVal strData As String(), ByVal intI As Integer)
-        Dim intJ As Integer = intI
 
-        gudtチェックボックス項目Data(intJ).mintFlag = strData(1)
-        gudtチェックボックス項目Data(intJ).mstrGbxNm = strData(2)
-        gudtチェックボックス項目Data(intJ).mintLocationX = CInt(strData(3))
-        gudtチェックボックス項目Data(intJ).mintLocationY = CInt(strData(4))
-        gudtチェックボックス項目Data(intJ).mintSizeWidth = CInt(strData(5))
-        gudtチェックボックス項目Data(intJ).mintSizeHeight = CInt(strData(6))
+        gudtチェックボックス項目Data(intI).mintFlag = strData(1)
+        gudtチェックボックス項目Data(intI).mstrGbxNm = strData(2)
+        gudtチェックボックス項目Data(intI).mintLocationX = CInt(strData(3))
+        gudtチェックボックス項目Data(intI).mintLocationY = CInt(strData(4))
+        gudtチェックボックス項目Data(intI).mintSizeWidth = CInt(strData(5))
+        gudtチェックボックス項目Data(intI).mintSizeHeight = CInt(strData(6))
 
-        gudtチェックボックス項目Data(intJ).mblnchkNm1Flag = CBool(strData(7))
-        gudtチェックボックス項目Data(intJ).mintchkNm1_X = CInt(strData(8))
-        gudtチェックボックス項目Data(intJ).mintchkNm1_Y = CInt(strData(9))
-        gudtチェックボックス項目Data(intJ).mstrchkNm1 = CStr(strData(10)).Trim
-        gudtチェックボックス項目Data(intJ).mblnchkNm2Flag = CBool(strData(11))
-        gudtチェックボックス項目Data(intJ).mintchkNm2_X = CInt(strData(12))
-        gudtチェックボックス項目Data(intJ).mintchkNm2_Y = CInt(strData(13))
-        gudtチェックボックス項目Data(intJ).mstrchkNm2 = CStr(strData(14)).Trim
-        gudtチェックボックス項目Data(intJ).mblnchkNm3Flag = CBool(strData(15))
-        gudtチェックボックス項目Data(intJ).mintchkNm3_X = CInt(strData(16))
-        gudtチェックボックス項目Data(intJ).mintchkNm3_Y = CInt(strData(17))
-        gudtチェックボックス項目Data(intJ).mstrchkNm3 = CStr(strData(18)).Trim
-        gudtチェックボックス項目Data(intJ).mblnchkNm4Flag = CBool(strData(19))
-        gudtチェックボックス項目Data(intJ).mintchkNm4_X = CInt(strData(20))
-        gudtチェックボックス項目Data(intJ).mintchkNm4_Y = CInt(strData(21))
-        gudtチェックボックス項目Data(intJ).mstrchkNm4 = CStr(strData(22)).Trim
-        gudtチェックボックス項目Data(intJ).mblnchkNm5Flag = CBool(strData(23))
-        gudtチェックボックス項目Data(intJ).mintchkNm5_X = CInt(strData(24))
-        gudtチェックボックス項目Data(intJ).mintchkNm5_Y = CInt(strData(25))
-        gudtチェックボックス項目Data(intJ).mstrchkNm5 = CStr(strData(26)).Trim
-        gudtチェックボックス項目Data(intJ).mblnchkNm6Flag = CBool(strData(27))
-        gudtチェックボックス項目Data(intJ).mintchkNm6_X = CInt(strData(28))
-        gudtチェックボックス項目Data(intJ).mintchkNm6_Y = CInt(strData(29))
-        gudtチェックボックス項目Data(intJ).mstrchkNm6 = CStr(strData(30)).Trim
-        gudtチェックボックス項目Data(intJ).mblnchkNm7Flag = CBool(strData(31))
-        gudtチェックボックス項目Data(intJ).mintchkNm7_X = CInt(strData(32))
-        gudtチェックボックス項目Data(intJ).mintchkNm7_Y = CInt(strData(33))
-        gudtチェックボックス項目Data(intJ).mstrchkNm7 = CStr(strData(34)).Trim
-        gudtチェックボックス項目Data(intJ).mblnchkNm8Flag = CBool(strData(35))
-        gudtチェックボックス項目Data(intJ).mintchkNm8_X = CInt(strData(36))
-        gudtチェックボックス項目Data(intJ).mintchkNm8_Y = CInt(strData(37))
-        gudtチェックボックス項目Data(intJ).mstrchkNm8 = CStr(strData(38)).Trim
+        gudtチェックボックス項目Data(intI).mblnchkNm1Flag = CBool(strData(7))
+        gudtチェックボックス項目Data(intI).mintchkNm1_X = CInt(strData(8))
+        gudtチェックボックス項目Data(intI).mintchkNm1_Y = CInt(strData(9))
+        gudtチェックボックス項目Data(intI).mstrchkNm1 = strData(10).Trim
+        gudtチェックボックス項目Data(intI).mblnchkNm2Flag = CBool(strData(11))
+        gudtチェックボックス項目Data(intI).mintchkNm2_X = CInt(strData(12))
+        gudtチェックボックス項目Data(intI).mintchkNm2_Y = CInt(strData(13))
+        gudtチェックボックス項目Data(intI).mstrchkNm2 = strData(14).Trim
+        gudtチェックボックス項目Data(intI).mblnchkNm3Flag = CBool(strData(15))
+        gudtチェックボックス項目Data(intI).mintchkNm3_X = CInt(strData(16))
+        gudtチェックボックス項目Data(intI).mintchkNm3_Y = CInt(strData(17))
+        gudtチェックボックス項目Data(intI).mstrchkNm3 = strData(18).Trim
+        gudtチェックボックス項目Data(intI).mblnchkNm4Flag = CBool(strData(19))
+        gudtチェックボックス項目Data(intI).mintchkNm4_X = CInt(strData(20))
+        gudtチェックボックス項目Data(intI).mintchkNm4_Y = CInt(strData(21))
+        gudtチェックボックス項目Data(intI).mstrchkNm4 = strData(22).Trim
+        gudtチェックボックス項目Data(intI).mblnchkNm5Flag = CBool(strData(23))
+        gudtチェックボックス項目Data(intI).mintchkNm5_X = CInt(strData(24))
+        gudtチェックボックス項目Data(intI).mintchkNm5_Y = CInt(strData(25))
+        gudtチェックボックス項目Data(intI).mstrchkNm5 = strData(26).Trim
+        gudtチェックボックス項目Data(intI).mblnchkNm6Flag = CBool(strData(27))
+        gudtチェックボックス項目Data(intI).mintchkNm6_X = CInt(strData(28))
+        gudtチェックボックス項目Data(intI).mintchkNm6_Y = CInt(strData(29))
+        gudtチェックボックス項目Data(intI).mstrchkNm6 = strData(30).Trim
+        gudtチェックボックス項目Data(intI).mblnchkNm7Flag = CBool(strData(31))
+        gudtチェックボックス項目Data(intI).mintchkNm7_X = CInt(strData(32))
+        gudtチェックボックス項目Data(intI).mintchkNm7_Y = CInt(strData(33))
+        gudtチェックボックス項目Data(intI).mstrchkNm7 = strData(34).Trim
+        gudtチェックボックス項目Data(intI).mblnchkNm8Flag = CBool(strData(35))
+        gudtチェックボックス項目Data(intI).mintchkNm8_X = CInt(strData(36))
+        gudtチェックボックス項目Data(intI).mintchkNm8_Y = CInt(strData(37))
+        gudtチェックボックス項目Data(intI).mstrchkNm8 = strData(38).Trim
 
     End Sub
 
@@ -468,47 +467,46 @@ Public Class frmMT0208
     ''' index 38.
     ''' </summary>
     Private Sub subラジオボックス定義変換処理(ByVal strData As String(), ByVal intI As Integer)
-        Dim intJ As Integer = intI
 
-        gudtラジオボックス項目Data(intJ).mintFlag = strData(1)
-        gudtラジオボックス項目Data(intJ).mstrGbxNm = strData(2)
-        gudtラジオボックス項目Data(intJ).mintLocationX = CInt(strData(3))
-        gudtラジオボックス項目Data(intJ).mintLocationY = CInt(strData(4))
-        gudtラジオボックス項目Data(intJ).mintSizeWidth = CInt(strData(5))
-        gudtラジオボックス項目Data(intJ).mintSizeHeight = CInt(strData(6))
+        gudtラジオボックス項目Data(intI).mintFlag = strData(1)
+        gudtラジオボックス項目Data(intI).mstrGbxNm = strData(2)
+        gudtラジオボックス項目Data(intI).mintLocationX = CInt(strData(3))
+        gudtラジオボックス項目Data(intI).mintLocationY = CInt(strData(4))
+        gudtラジオボックス項目Data(intI).mintSizeWidth = CInt(strData(5))
+        gudtラジオボックス項目Data(intI).mintSizeHeight = CInt(strData(6))
 
-        gudtラジオボックス項目Data(intJ).mblnchkNm1Flag = CBool(strData(7))
-        gudtラジオボックス項目Data(intJ).mintchkNm1_X = CInt(strData(8))
-        gudtラジオボックス項目Data(intJ).mintchkNm1_Y = CInt(strData(9))
-        gudtラジオボックス項目Data(intJ).mstrchkNm1 = CStr(strData(10)).Trim
-        gudtラジオボックス項目Data(intJ).mblnchkNm2Flag = CBool(strData(11))
-        gudtラジオボックス項目Data(intJ).mintchkNm2_X = CInt(strData(12))
-        gudtラジオボックス項目Data(intJ).mintchkNm2_Y = CInt(strData(13))
-        gudtラジオボックス項目Data(intJ).mstrchkNm2 = CStr(strData(14)).Trim
-        gudtラジオボックス項目Data(intJ).mblnchkNm3Flag = CBool(strData(15))
-        gudtラジオボックス項目Data(intJ).mintchkNm3_X = CInt(strData(16))
-        gudtラジオボックス項目Data(intJ).mintchkNm3_Y = CInt(strData(17))
-        gudtラジオボックス項目Data(intJ).mstrchkNm3 = CStr(strData(18)).Trim
-        gudtラジオボックス項目Data(intJ).mblnchkNm4Flag = CBool(strData(19))
-        gudtラジオボックス項目Data(intJ).mintchkNm4_X = CInt(strData(20))
-        gudtラジオボックス項目Data(intJ).mintchkNm4_Y = CInt(strData(21))
-        gudtラジオボックス項目Data(intJ).mstrchkNm4 = CStr(strData(22)).Trim
-        gudtラジオボックス項目Data(intJ).mblnchkNm5Flag = CBool(strData(23))
-        gudtラジオボックス項目Data(intJ).mintchkNm5_X = CInt(strData(24))
-        gudtラジオボックス項目Data(intJ).mintchkNm5_Y = CInt(strData(25))
-        gudtラジオボックス項目Data(intJ).mstrchkNm5 = CStr(strData(26)).Trim
-        gudtラジオボックス項目Data(intJ).mblnchkNm6Flag = CBool(strData(27))
-        gudtラジオボックス項目Data(intJ).mintchkNm6_X = CInt(strData(28))
-        gudtラジオボックス項目Data(intJ).mintchkNm6_Y = CInt(strData(29))
-        gudtラジオボックス項目Data(intJ).mstrchkNm6 = CStr(strData(30)).Trim
-        gudtラジオボックス項目Data(intJ).mblnchkNm7Flag = CBool(strData(31))
-        gudtラジオボックス項目Data(intJ).mintchkNm7_X = CInt(strData(32))
-        gudtラジオボックス項目Data(intJ).mintchkNm7_Y = CInt(strData(33))
-        gudtラジオボックス項目Data(intJ).mstrchkNm7 = CStr(strData(34)).Trim
-        gudtラジオボックス項目Data(intJ).mblnchkNm8Flag = CBool(strData(35))
-        gudtラジオボックス項目Data(intJ).mintchkNm8_X = CInt(strData(36))
-        gudtラジオボックス項目Data(intJ).mintchkNm8_Y = CInt(strData(37))
-        gudtラジオボックス項目Data(intJ).mstrchkNm8 = CStr(strData(38)).Trim
+        gudtラジオボックス項目Data(intI).mblnchkNm1Flag = CBool(strData(7))
+        gudtラジオボックス項目Data(intI).mintchkNm1_X = CInt(strData(8))
+        gudtラジオボックス項目Data(intI).mintchkNm1_Y = CInt(strData(9))
+        gudtラジオボックス項目Data(intI).mstrchkNm1 = strData(10).Trim
+        gudtラジオボックス項目Data(intI).mblnchkNm2Flag = CBool(strData(11))
+        gudtラジオボックス項目Data(intI).mintchkNm2_X = CInt(strData(12))
+        gudtラジオボックス項目Data(intI).mintchkNm2_Y = CInt(strData(13))
+        gudtラジオボックス項目Data(intI).mstrchkNm2 = strData(14).Trim
+        gudtラジオボックス項目Data(intI).mblnchkNm3Flag = CBool(strData(15))
+        gudtラジオボックス項目Data(intI).mintchkNm3_X = CInt(strData(16))
+        gudtラジオボックス項目Data(intI).mintchkNm3_Y = CInt(strData(17))
+        gudtラジオボックス項目Data(intI).mstrchkNm3 = strData(18).Trim
+        gudtラジオボックス項目Data(intI).mblnchkNm4Flag = CBool(strData(19))
+        gudtラジオボックス項目Data(intI).mintchkNm4_X = CInt(strData(20))
+        gudtラジオボックス項目Data(intI).mintchkNm4_Y = CInt(strData(21))
+        gudtラジオボックス項目Data(intI).mstrchkNm4 = strData(22).Trim
+        gudtラジオボックス項目Data(intI).mblnchkNm5Flag = CBool(strData(23))
+        gudtラジオボックス項目Data(intI).mintchkNm5_X = CInt(strData(24))
+        gudtラジオボックス項目Data(intI).mintchkNm5_Y = CInt(strData(25))
+        gudtラジオボックス項目Data(intI).mstrchkNm5 = strData(26).Trim
+        gudtラジオボックス項目Data(intI).mblnchkNm6Flag = CBool(strData(27))
+        gudtラジオボックス項目Data(intI).mintchkNm6_X = CInt(strData(28))
+        gudtラジオボックス項目Data(intI).mintchkNm6_Y = CInt(strData(29))
+        gudtラジオボックス項目Data(intI).mstrchkNm6 = strData(30).Trim
+        gudtラジオボックス項目Data(intI).mblnchkNm7Flag = CBool(strData(31))
+        gudtラジオボックス項目Data(intI).mintchkNm7_X = CInt(strData(32))
+        gudtラジオボックス項目Data(intI).mintchkNm7_Y = CInt(strData(33))
+        gudtラジオボックス項目Data(intI).mstrchkNm7 = strData(34).Trim
+        gudtラジオボックス項目Data(intI).mblnchkNm8Flag = CBool(strData(35))
+        gudtラジオボックス項目Data(intI).mintchkNm8_X = CInt(strData(36))
+        gudtラジオボックス項目Data(intI).mintchkNm8_Y = CInt(strData(37))
+        gudtラジオボックス項目Data(intI).mstrchkNm8 = strData(38).Trim
 
     End Sub
 
@@ -520,39 +518,38 @@ Public Class frmMT0208
     ''' non-numeric value throws.
     ''' </summary>
     Private Sub sub各項目定義変換処理(ByVal strData As String(), ByVal intI As Integer)
-        Dim intJ As Integer = intI
 
-        gudt項目Data(intJ).mstrName = strData(1)
-        gudt項目Data(intJ).mintFlag = strData(2)
-        gudt項目Data(intJ).mintKey = strData(3)
-        gudt項目Data(intJ).mintPosX = strData(4)
-        gudt項目Data(intJ).mintPosY = strData(5)
-        gudt項目Data(intJ).mintIndex = strData(6)
-        gudt項目Data(intJ).mintTabStop = strData(7)
-        gudt項目Data(intJ).mintHome = strData(8)
-        gudt項目Data(intJ).mintOrder = strData(9)
-        gudt項目Data(intJ).mintNoteFlag = strData(10)
-        gudt項目Data(intJ).mstrNoteContents = strData(11)
+        gudt項目Data(intI).mstrName = strData(1)
+        gudt項目Data(intI).mintFlag = strData(2)
+        gudt項目Data(intI).mintKey = strData(3)
+        gudt項目Data(intI).mintPosX = strData(4)
+        gudt項目Data(intI).mintPosY = strData(5)
+        gudt項目Data(intI).mintIndex = strData(6)
+        gudt項目Data(intI).mintTabStop = strData(7)
+        gudt項目Data(intI).mintHome = strData(8)
+        gudt項目Data(intI).mintOrder = strData(9)
+        gudt項目Data(intI).mintNoteFlag = strData(10)
+        gudt項目Data(intI).mstrNoteContents = strData(11)
         ' ToTxtFlag counts only for items whose Flag is 1; hidden items always get 0.
-        If gudt項目Data(intJ).mintFlag = 1 Then
-            gudt項目Data(intJ).mintToTxtFlag = strData(12)
+        If gudt項目Data(intI).mintFlag = 1 Then
+            gudt項目Data(intI).mintToTxtFlag = strData(12)
         Else
-            gudt項目Data(intJ).mintToTxtFlag = 0
+            gudt項目Data(intI).mintToTxtFlag = 0
         End If
         ' The 品番 record (index 16) keeps its range as text, because its default upper bound is
         ' letters that CLng cannot convert. Every other record must hold numbers in fields 13 and
         ' 14.
         If intI = C_品番 Then
-            gudt項目Data(intJ).mstrInitFrom = strData(13)
-            gudt項目Data(intJ).mstrInitTo = CStr(strData(14)).Trim
+            gudt項目Data(intI).mstrInitFrom = strData(13)
+            gudt項目Data(intI).mstrInitTo = strData(14).Trim
         Else
-            gudt項目Data(intJ).mlngInitFrom = CLng(strData(13))
-            gudt項目Data(intJ).mlngInitTo = CLng(strData(14))
+            gudt項目Data(intI).mlngInitFrom = CLng(strData(13))
+            gudt項目Data(intI).mlngInitTo = CLng(strData(14))
         End If
-        gudt項目Data(intJ).mintNnsMaxByte = CInt(strData(15))
-        gudt項目Data(intJ).mintCopyFlag = CInt(strData(16))
-        gudt項目Data(intJ).mstrMemo1 = strData(17)
-        gudt項目Data(intJ).mstrMemo2 = strData(18)
+        gudt項目Data(intI).mintNnsMaxByte = CInt(strData(15))
+        gudt項目Data(intI).mintCopyFlag = CInt(strData(16))
+        gudt項目Data(intI).mstrMemo1 = strData(17)
+        gudt項目Data(intI).mstrMemo2 = strData(18)
 
     End Sub
 
@@ -579,39 +576,38 @@ Public Class frmMT0208
     End Sub
 
     Private Sub sub帳票ヘッダー項目定義変換処理(ByVal strData As String(), ByVal intI As Integer)
-        Dim intJ As Integer = intI
 
-        gudt帳票ヘッダー項目Data(intJ).mstrHeaderNm1 = strData(1)
-        gudt帳票ヘッダー項目Data(intJ).mstrHeaderNm2 = strData(2)
-        gudt帳票ヘッダー項目Data(intJ).mstrHeaderNm3 = strData(3)
-        gudt帳票ヘッダー項目Data(intJ).mstrHeaderNm4 = strData(4)
-        gudt帳票ヘッダー項目Data(intJ).mstrHeaderNm5 = strData(5)
-        gudt帳票ヘッダー項目Data(intJ).mstrHeaderNm6 = strData(6)
-        gudt帳票ヘッダー項目Data(intJ).mstrHeaderNm7 = strData(7)
-        gudt帳票ヘッダー項目Data(intJ).mstrHeaderNm8 = strData(8)
-        gudt帳票ヘッダー項目Data(intJ).mstrHeaderNm9 = strData(9)
-        gudt帳票ヘッダー項目Data(intJ).mstrHeaderNm10 = strData(10)
-        gudt帳票ヘッダー項目Data(intJ).mstrHeaderNm11 = strData(11)
-        gudt帳票ヘッダー項目Data(intJ).mstrHeaderNm12 = strData(12)
-        gudt帳票ヘッダー項目Data(intJ).mstrHeaderNm13 = strData(13)
-        gudt帳票ヘッダー項目Data(intJ).mstrHeaderNm14 = strData(14)
-        gudt帳票ヘッダー項目Data(intJ).mstrHeaderNm15 = strData(15)
-        gudt帳票ヘッダー項目Data(intJ).mstrHeaderNm16 = strData(16)
-        gudt帳票ヘッダー項目Data(intJ).mstrHeaderNm17 = strData(17)
-        gudt帳票ヘッダー項目Data(intJ).mstrHeaderNm18 = strData(18)
-        gudt帳票ヘッダー項目Data(intJ).mstrHeaderNm19 = strData(19)
-        gudt帳票ヘッダー項目Data(intJ).mstrHeaderNm20 = strData(20)
-        gudt帳票ヘッダー項目Data(intJ).mstrHeaderNm21 = strData(21)
-        gudt帳票ヘッダー項目Data(intJ).mstrHeaderNm22 = strData(22)
-        gudt帳票ヘッダー項目Data(intJ).mstrHeaderNm23 = strData(23)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm1 = strData(1)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm2 = strData(2)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm3 = strData(3)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm4 = strData(4)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm5 = strData(5)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm6 = strData(6)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm7 = strData(7)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm8 = strData(8)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm9 = strData(9)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm10 = strData(10)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm11 = strData(11)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm12 = strData(12)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm13 = strData(13)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm14 = strData(14)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm15 = strData(15)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm16 = strData(16)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm17 = strData(17)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm18 = strData(18)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm19 = strData(19)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm20 = strData(20)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm21 = strData(21)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm22 = strData(22)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm23 = strData(23)
         ' The record needs at least 31 fields; a shorter record throws.
-        gudt帳票ヘッダー項目Data(intJ).mstrHeaderNm24 = strData(24)
-        gudt帳票ヘッダー項目Data(intJ).mstrHeaderNm25 = strData(25)
-        gudt帳票ヘッダー項目Data(intJ).mstrHeaderNm26 = strData(26)
-        gudt帳票ヘッダー項目Data(intJ).mstrHeaderNm27 = strData(27)
-        gudt帳票ヘッダー項目Data(intJ).mstrHeaderNm28 = strData(28)
-        gudt帳票ヘッダー項目Data(intJ).mstrHeaderNm29 = strData(29)
-        gudt帳票ヘッダー項目Data(intJ).mstrHeaderNm30 = strData(30)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm24 = strData(24)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm25 = strData(25)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm26 = strData(26)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm27 = strData(27)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm28 = strData(28)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm29 = strData(29)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm30 = strData(30)
 
     End Sub
 
@@ -699,7 +695,7 @@ Public Class frmMT0208
                             .CntFP.cntsubFP_Disp(6)
                             .CntFP.mcntFPstrMsg = "印刷レイアウト作成中 ・・・"
                             .CntFP.cntsubFP_Disp(5)
-                            CType(.CntFP, Control).Refresh()
+                            .CntFP.Refresh()
                             .Refresh()
                             .Cursor = Cursors.WaitCursor
                             Call MakeReportDocument(rpt)
@@ -723,7 +719,7 @@ Public Class frmMT0208
                                 If .FncGET_MSG(24, 24) = True Then gFrmプリント範囲.CntFP.mcntFPstrMsg = .mstrMsg_1
                             End With
                             .CntFP.cntsubFP_Disp(5)
-                            CType(.CntFP, Control).Refresh()
+                            .CntFP.Refresh()
                             .Refresh()
                             .Cursor = Cursors.WaitCursor
                             Call MakeReportDocument(rpt)
@@ -749,7 +745,7 @@ Public Class frmMT0208
                                 If .FncGET_MSG(28, 28) = True Then gFrmプリント範囲.CntFP.mcntFPstrMsg = .mstrMsg_1
                             End With
                             .CntFP.cntsubFP_Disp(5)
-                            CType(.CntFP, Control).Refresh()
+                            .CntFP.Refresh()
                             .Refresh()
                             Dim wPDF_File As Integer
                             wPDF_File = subPDFFile_Out()
@@ -759,7 +755,7 @@ Public Class frmMT0208
                                 .Cursor = Cursors.WaitCursor
                                 .CntFP.mcntFPstrMsg = "ＰＤＦファイル作成中 ・・・"
                                 .CntFP.cntsubFP_Disp(5)
-                                CType(.CntFP, Control).Refresh()
+                                .CntFP.Refresh()
                                 .Refresh()
                                 Dim psp As New PdfExport()
                                 Call MakeReportDocument(rpt)
@@ -1684,7 +1680,7 @@ Public Class frmMT0208
             .cntsubFP_Disp(6)
             .mcntFPstrMsg = "抽出データの編集中 ・・・"
             .cntsubFP_Disp(5)
-            CType(gFrmプリント範囲.CntFP, Control).Refresh()
+            .Refresh()
         End With
         Dim objTENPO As clsTENPO.mclsTENPO
         Dim objSIIRE As clsSIIRE.mclsSIIRE
