@@ -489,29 +489,28 @@ Public Class rptHacyu
         '店舗委託時
         If gintAddrType = 1 Then
             ' A new lookup object per slip, so no store data carries over from the previous slip.
-            Dim clsTENPO1 As New clsTENPO.mclsTENPO
+            Dim objTENPO As New clsTENPO.mclsTENPO
 
             'DB接続設定
-            clsTENPO1.mcnnMate = gobjCommDB.mcnnMate
-            clsTENPO1.mobjcommDB = gobjCommDB
+            objTENPO.mcnnMate = gobjCommDB.mcnnMate
+            objTENPO.mobjcommDB = gobjCommDB
 
             '会社コード
-            clsTENPO1.mudtTENPO(0).mintKAISYA = gintIni会社
+            objTENPO.mudtTENPO(0).mintKAISYA = gintIni会社
             '店舗コード
-            clsTENPO1.mudtTENPO(0).mintCD = CInt(Me.txtTENPO.Text)
+            objTENPO.mudtTENPO(0).mintCD = CInt(Me.txtTENPO.Text)
 
             '店舗マスター検索
-            clsTENPO1.fnc店舗_get()
+            objTENPO.fnc店舗_get()
 
-            With clsTENPO1
+            With objTENPO
                 ' Only element 0 is read, matching the single key set above. The result of the
                 ' lookup is not checked before its fields are used.
-                Dim lngLop As Integer = 0
                 Me.lblCompany.Text = gudtSystmInfo.mstrNM
-                Me.lblAddress1.Text = .mudtTENPO(lngLop).mstrADDR1
-                Me.lblAddress2.Text = .mudtTENPO(lngLop).mstrADDR2
-                Me.lblTel.Text = "TEL: " & .mudtTENPO(lngLop).mstrTEL
-                Me.lblFax.Text = "FAX: " & .mudtTENPO(lngLop).mstrFAX
+                Me.lblAddress1.Text = .mudtTENPO(0).mstrADDR1
+                Me.lblAddress2.Text = .mudtTENPO(0).mstrADDR2
+                Me.lblTel.Text = "TEL: " & .mudtTENPO(0).mstrTEL
+                Me.lblFax.Text = "FAX: " & .mudtTENPO(0).mstrFAX
 
             End With
 
@@ -525,31 +524,30 @@ Public Class rptHacyu
         If gintAddrSiire = 1 Then
             ' A new lookup object per slip, so no supplier data carries over from the previous
             ' slip.
-            Dim clsSIIRE1 As New clsSIIRE.mclsSIIRE
+            Dim objSIIRE As New clsSIIRE.mclsSIIRE
 
             'DB接続設定
-            clsSIIRE1.mcnnMate = gobjCommDB.mcnnMate
-            clsSIIRE1.mobjcommDB = gobjCommDB
+            objSIIRE.mcnnMate = gobjCommDB.mcnnMate
+            objSIIRE.mobjcommDB = gobjCommDB
 
             '配列長設定
-            ReDim clsSIIRE1.mudtSIIRE(0)
+            ReDim objSIIRE.mudtSIIRE(0)
 
             '会社コード
-            clsSIIRE1.mudtSIIRE(0).mintKAISYA = gintIni会社
+            objSIIRE.mudtSIIRE(0).mintKAISYA = gintIni会社
             '仕入先コード
-            clsSIIRE1.mudtSIIRE(0).mintCD = CInt(Me.txtSIIRE.Text)
+            objSIIRE.mudtSIIRE(0).mintCD = CInt(Me.txtSIIRE.Text)
 
             '仕入先マスター検索
-            clsSIIRE1.fnc仕入先_get()
+            objSIIRE.fnc仕入先_get()
 
-            With clsSIIRE1
+            With objSIIRE
                 ' Only element 0 is read, matching the single key set above.
-                Dim lngLop As Integer = 0
 
-                Me.lblAddr1_SIIRE.Text = .mudtSIIRE(lngLop).mstrADDR1
-                Me.lblAddr2_SIIRE.Text = .mudtSIIRE(lngLop).mstrADDR2
-                Me.lblTel_SIIRE.Text = "TEL: " & .mudtSIIRE(lngLop).mstrTEL
-                Me.lblFax_SIIRE.Text = "FAX: " & .mudtSIIRE(lngLop).mstrFAX
+                Me.lblAddr1_SIIRE.Text = .mudtSIIRE(0).mstrADDR1
+                Me.lblAddr2_SIIRE.Text = .mudtSIIRE(0).mstrADDR2
+                Me.lblTel_SIIRE.Text = "TEL: " & .mudtSIIRE(0).mstrTEL
+                Me.lblFax_SIIRE.Text = "FAX: " & .mudtSIIRE(0).mstrFAX
 
             End With
 

@@ -403,15 +403,15 @@ Public Class rptHacyu1
         ' not hold an integer.
         If gintAddrType = 1 Then
             '店舗住所出力
-            Dim mclsTENPO As New clsTENPO.mclsTENPO
-            With mclsTENPO
+            Dim objTENPO As New clsTENPO.mclsTENPO
+            With objTENPO
                 .mcnnMate = gobjCommDB.mcnnMate
                 .mobjcommDB = gobjCommDB
                 .mudtTENPO(0).mintKAISYA = gintIni会社
                 '上のGroupHeaderでconvert済みなのでこれで問題ない
                 .mudtTENPO(0).mintCD = CInt(txtTENPO.Text)
                 .fnc店舗_get()
-                With mclsTENPO
+                With objTENPO
                     lblCompany.Text = gudtSystmInfo.mstrNM
                     lblAddress1.Text = .mudtTENPO(0).mstrADDR1
                     lblAddress2.Text = .mudtTENPO(0).mstrADDR2
@@ -439,8 +439,8 @@ Public Class rptHacyu1
         ' is not 1, this section has zero height, so nothing is looked up.
         If gintAddrSiire = 1 Then
             '発注先住所出力
-            Dim mclsSIIRE As New clsSIIRE.mclsSIIRE 'クラスのインスタンス
-            With mclsSIIRE                          '仕入先ＣＬＳオープン
+            Dim objSIIRE As New clsSIIRE.mclsSIIRE 'クラスのインスタンス
+            With objSIIRE                          '仕入先ＣＬＳオープン
                 .mcnnMate = gobjCommDB.mcnnMate
                 .mobjcommDB = gobjCommDB
                 ' This is a one-element array, upper bound 0, that holds the single supplier being
@@ -451,7 +451,7 @@ Public Class rptHacyu1
                 .mudtSIIRE(0).mintCD = CInt(txtSIIRE.Text)
                 .fnc仕入先_get() 'DBへ問い合わせ
                 '値を戻す
-                With mclsSIIRE
+                With objSIIRE
                     lblAddr1_SIIRE.Text = .mudtSIIRE(0).mstrADDR1
                     lblAddr2_SIIRE.Text = .mudtSIIRE(0).mstrADDR2
                     lblTel_SIIRE.Text = "TEL: " & .mudtSIIRE(0).mstrTEL

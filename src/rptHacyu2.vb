@@ -342,7 +342,7 @@ Public Class rptHacyu2
         InitializeReport()
     End Sub
 
-    Private Sub rptHacyu_DataInitialize(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.DataInitialize
+    Private Sub rptHacyu2_DataInitialize(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.DataInitialize
         With Me
             ' Fixed heights keep the nine-lines-per-page count true. A detail row that grew could
             ' push a line onto another page without the counter knowing, and the remark box could
@@ -399,8 +399,7 @@ Public Class rptHacyu2
             .SummaryRunning = DataDynamics.ActiveReports.SummaryRunning.Group
             .SummaryType = DataDynamics.ActiveReports.SummaryType.PageCount
         End With
-        ' Total page count of the current slip. It is only read to decide whether page numbering
-        ' is shown and is never made visible.
+        ' Total page count of the current slip. It also decides whether page numbering is shown.
         With Me.txtPageTotal
             .SummaryGroup = "GroupHeader5"
             .SummaryRunning = DataDynamics.ActiveReports.SummaryRunning.None
@@ -449,16 +448,16 @@ Public Class rptHacyu2
         Else
             ' Without supplier address lines, the supplier name, Label11 and Line17 move to fixed
             ' coordinates. These numbers belong to the rpx layout and must be changed with it.
-            Dim LocX As PointF
-            LocX.X = 0.348
-            LocX.Y = 0.354
-            Me.txtSIIRE_NM.Location = LocX
-            LocX.X = 2.464
-            LocX.Y = 0.354
-            Me.Label11.Location = LocX
-            LocX.X = 0.325
-            LocX.Y = 0.591
-            Me.Line17.Location = LocX
+            Dim pt As PointF
+            pt.X = 0.348
+            pt.Y = 0.354
+            Me.txtSIIRE_NM.Location = pt
+            pt.X = 2.464
+            pt.Y = 0.354
+            Me.Label11.Location = pt
+            pt.X = 0.325
+            pt.Y = 0.591
+            Me.Line17.Location = pt
 
         End If
 
@@ -526,12 +525,11 @@ Public Class rptHacyu2
 
             With objTENPO
                 ' Only the first returned store record is used.
-                Dim intTen As Integer = 0
                 Me.lblCompany.Text = gudtSystmInfo.mstrNM
-                Me.lblAddress1.Text = .mudtTENPO(intTen).mstrADDR1
-                Me.lblAddress2.Text = .mudtTENPO(intTen).mstrADDR2
-                Me.lblTel.Text = "TEL: " & .mudtTENPO(intTen).mstrTEL
-                Me.lblFax.Text = "FAX: " & .mudtTENPO(intTen).mstrFAX
+                Me.lblAddress1.Text = .mudtTENPO(0).mstrADDR1
+                Me.lblAddress2.Text = .mudtTENPO(0).mstrADDR2
+                Me.lblTel.Text = "TEL: " & .mudtTENPO(0).mstrTEL
+                Me.lblFax.Text = "FAX: " & .mudtTENPO(0).mstrFAX
             End With
         End If
 
@@ -552,12 +550,11 @@ Public Class rptHacyu2
             objSIIRE.fnc仕入先_get()
 
             With objSIIRE
-                Dim intTen As Integer = 0
 
-                Me.lblAddr1_SIIRE.Text = .mudtSIIRE(intTen).mstrADDR1
-                Me.lblAddr2_SIIRE.Text = .mudtSIIRE(intTen).mstrADDR2
-                Me.lblTel_SIIRE.Text = "TEL: " & .mudtSIIRE(intTen).mstrTEL
-                Me.lblFax_SIIRE.Text = "FAX: " & .mudtSIIRE(intTen).mstrFAX
+                Me.lblAddr1_SIIRE.Text = .mudtSIIRE(0).mstrADDR1
+                Me.lblAddr2_SIIRE.Text = .mudtSIIRE(0).mstrADDR2
+                Me.lblTel_SIIRE.Text = "TEL: " & .mudtSIIRE(0).mstrTEL
+                Me.lblFax_SIIRE.Text = "FAX: " & .mudtSIIRE(0).mstrFAX
             End With
         End If
 

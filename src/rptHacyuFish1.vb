@@ -224,7 +224,7 @@ Public Class rptHacyuFish1
         Me.txtBIKO = CType(Me.PageFooter.Controls(2), DataDynamics.ActiveReports.TextBox)
     End Sub
 
-    Private Sub rptHacyuFish_DataInitialize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.DataInitialize
+    Private Sub rptHacyuFish1_DataInitialize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.DataInitialize
         With Me
             ' Single-line text and a fixed Detail height keep every row the same size. A long
             ' name cannot wrap, grow its row and push the page past the 22 rows counted in
@@ -349,27 +349,25 @@ Public Class rptHacyuFish1
         ' from the system settings. This runs each time the slip header prints, so the lookup
         ' repeats on every page where the header appears.
         If gintAddrType = 1 Then
-            Dim cTENPO As New clsTENPO.mclsTENPO
-            Dim i As Integer
+            Dim objTENPO As New clsTENPO.mclsTENPO
 
-            cTENPO.mcnnMate = gobjCommDB.mcnnMate
-            cTENPO.mobjcommDB = gobjCommDB
+            objTENPO.mcnnMate = gobjCommDB.mcnnMate
+            objTENPO.mobjcommDB = gobjCommDB
 
             ' Element 0 carries the lookup keys into fnc店舗_get, and the result is then read
             ' back from that same element.
-            cTENPO.mudtTENPO(0).mintKAISYA = gintIni会社
+            objTENPO.mudtTENPO(0).mintKAISYA = gintIni会社
             ' CInt raises an error if the store code text is empty or not numeric.
-            cTENPO.mudtTENPO(0).mintCD = CInt(Me.txtTENPO.Text)
+            objTENPO.mudtTENPO(0).mintCD = CInt(Me.txtTENPO.Text)
 
-            cTENPO.fnc店舗_get()
+            objTENPO.fnc店舗_get()
 
-            With cTENPO
-                i = 0
+            With objTENPO
                 lblCompany.Text = gudtSystmInfo.mstrNM
-                lblAddress1.Text = .mudtTENPO(i).mstrADDR1
-                lblAddress2.Text = .mudtTENPO(i).mstrADDR2
-                lblTel.Text = "TEL: " & .mudtTENPO(i).mstrTEL
-                lblFax.Text = "FAX: " & .mudtTENPO(i).mstrFAX
+                lblAddress1.Text = .mudtTENPO(0).mstrADDR1
+                lblAddress2.Text = .mudtTENPO(0).mstrADDR2
+                lblTel.Text = "TEL: " & .mudtTENPO(0).mstrTEL
+                lblFax.Text = "FAX: " & .mudtTENPO(0).mstrFAX
             End With
 
         End If

@@ -294,7 +294,7 @@ Public Class rptHacyuFish2
 
 #End Region
 
-    Private Sub rptHacyuFish_DataInitialize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.DataInitialize
+    Private Sub rptHacyuFish2_DataInitialize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.DataInitialize
         '*** バインド項目初期化
 
         With Me
@@ -427,7 +427,7 @@ Public Class rptHacyuFish2
     End Sub
 
     Private Sub GroupHeader5_BeforePrint(ByVal sender As Object, ByVal e As System.EventArgs) Handles GroupHeader5.BeforePrint
-        Dim clsTENPO As clsTENPO.mclsTENPO
+        Dim objTENPO As clsTENPO.mclsTENPO
 
         'ページの印刷・非印刷
         If 2 > CInt(Me.txtPageTotal.Text) Then
@@ -448,35 +448,34 @@ Public Class rptHacyuFish2
             '================================================================================	
             '	店舗マスタデータセット
             '================================================================================
-            clsTENPO = New clsTENPO.mclsTENPO
+            objTENPO = New clsTENPO.mclsTENPO
 
             ' The lookup runs through the shared connection and DB object, so no connection is
             ' opened here.
-            clsTENPO.mcnnMate = gobjCommDB.mcnnMate
-            clsTENPO.mobjcommDB = gobjCommDB
+            objTENPO.mcnnMate = gobjCommDB.mcnnMate
+            objTENPO.mobjcommDB = gobjCommDB
 
-            clsTENPO.mudtTENPO(0).mintKAISYA = gintIni会社
+            objTENPO.mudtTENPO(0).mintKAISYA = gintIni会社
             ' The store key is the company from the settings plus the TENPO value of the current
             ' group. CInt throws if txtTENPO is empty or not numeric.
-            clsTENPO.mudtTENPO(0).mintCD = CInt(Me.txtTENPO.Text)
+            objTENPO.mudtTENPO(0).mintCD = CInt(Me.txtTENPO.Text)
 
             ' The lookup runs once per slip header print, and that includes each repeated header
             ' on continuation pages.
-            clsTENPO.fnc店舗_get()
+            objTENPO.fnc店舗_get()
 
-            With clsTENPO
-                Dim intCnt As Integer = 0
+            With objTENPO
                 ' Only element 0 of the result is read. The store address replaces the system
                 ' address set in DataInitialize, for this slip only until the next header print.
                 Me.lblCompany.Text = gudtSystmInfo.mstrNM
-                Me.lblAddress1.Text = .mudtTENPO(intCnt).mstrADDR1
-                Me.lblAddress2.Text = .mudtTENPO(intCnt).mstrADDR2
-                Me.lblTel.Text = "TEL: " & .mudtTENPO(intCnt).mstrTEL
-                Me.lblFax.Text = "FAX: " & .mudtTENPO(intCnt).mstrFAX
+                Me.lblAddress1.Text = .mudtTENPO(0).mstrADDR1
+                Me.lblAddress2.Text = .mudtTENPO(0).mstrADDR2
+                Me.lblTel.Text = "TEL: " & .mudtTENPO(0).mstrTEL
+                Me.lblFax.Text = "FAX: " & .mudtTENPO(0).mstrFAX
 
             End With
 
-            clsTENPO = Nothing
+            objTENPO = Nothing
         End If
     End Sub
 
@@ -493,42 +492,41 @@ Public Class rptHacyuFish2
     End Sub
 
     Private Sub GroupHeader4_BeforePrint(ByVal sender As Object, ByVal e As System.EventArgs) Handles GroupHeader4.BeforePrint
-        Dim clsSIIRE As clsSIIRE.mclsSIIRE
+        Dim objSIIRE As clsSIIRE.mclsSIIRE
 
         '住所仕入先ファイル参照の場合
         If gintAddrSiire = 1 Then
             '================================================================================	
             '	仕入先マスタデータセット
             '================================================================================
-            clsSIIRE = New clsSIIRE.mclsSIIRE
+            objSIIRE = New clsSIIRE.mclsSIIRE
 
-            clsSIIRE.mcnnMate = gobjCommDB.mcnnMate
-            clsSIIRE.mobjcommDB = gobjCommDB
+            objSIIRE.mcnnMate = gobjCommDB.mcnnMate
+            objSIIRE.mobjcommDB = gobjCommDB
 
             ' The array is sized to exactly one element before the key is filled in. Only element
             ' 0 is used as both input and output.
-            ReDim clsSIIRE.mudtSIIRE(0)
+            ReDim objSIIRE.mudtSIIRE(0)
 
-            clsSIIRE.mudtSIIRE(0).mintKAISYA = gintIni会社
+            objSIIRE.mudtSIIRE(0).mintKAISYA = gintIni会社
             ' The supplier key is the company plus the SIIRE value of the current group. CInt
             ' throws if txtSIIRE is empty or not numeric.
-            clsSIIRE.mudtSIIRE(0).mintCD = CInt(Me.txtSIIRE.Text)
+            objSIIRE.mudtSIIRE(0).mintCD = CInt(Me.txtSIIRE.Text)
 
-            clsSIIRE.fnc仕入先_get()
+            objSIIRE.fnc仕入先_get()
 
-            With clsSIIRE
-                Dim intCnt As Integer = 0
+            With objSIIRE
                 ' This fills only when gintAddrSiire = 1, the same flag that keeps GroupHeader4 at
                 ' full height. In the other case the block is collapsed and these labels are not
                 ' printed.
-                Me.lblAddr1_SIIRE.Text = .mudtSIIRE(intCnt).mstrADDR1
-                Me.lblAddr2_SIIRE.Text = .mudtSIIRE(intCnt).mstrADDR2
-                Me.lblTel_SIIRE.Text = "TEL: " & .mudtSIIRE(intCnt).mstrTEL
-                Me.lblFax_SIIRE.Text = "FAX: " & .mudtSIIRE(intCnt).mstrFAX
+                Me.lblAddr1_SIIRE.Text = .mudtSIIRE(0).mstrADDR1
+                Me.lblAddr2_SIIRE.Text = .mudtSIIRE(0).mstrADDR2
+                Me.lblTel_SIIRE.Text = "TEL: " & .mudtSIIRE(0).mstrTEL
+                Me.lblFax_SIIRE.Text = "FAX: " & .mudtSIIRE(0).mstrFAX
 
             End With
 
-            clsSIIRE = Nothing
+            objSIIRE = Nothing
         End If
 
     End Sub
