@@ -9,7 +9,7 @@ Namespace Frmプリント範囲
         Inherits System.Windows.Forms.Form
 
         Public Structure Command項目
-            Dim mstrConnand As String
+            Dim mstrCommand As String
         End Structure
 
         Public Structure チェックボックス項目

@@ -562,15 +562,15 @@ Public Class frmMT0208
         For intJ = 0 To strData.GetUpperBound(0)
             Select Case intJ
                 Case 0
-                    gudtCommandData(1).mstrConnand = strData(0)
+                    gudtCommandData(1).mstrCommand = strData(0)
                 Case 1
-                    gudtCommandData(2).mstrConnand = strData(1)
+                    gudtCommandData(2).mstrCommand = strData(1)
                 Case 2
-                    gudtCommandData(3).mstrConnand = strData(2)
+                    gudtCommandData(3).mstrCommand = strData(2)
                 Case 3
-                    gudtCommandData(4).mstrConnand = strData(3)
+                    gudtCommandData(4).mstrCommand = strData(3)
                 Case 4
-                    gudtCommandData(5).mstrConnand = strData(4)
+                    gudtCommandData(5).mstrCommand = strData(4)
             End Select
         Next
     End Sub
@@ -1244,12 +1244,12 @@ Public Class frmMT0208
     'Commandラインの入力状況に応じて処理を行う
     Private Sub subCommand_処理()
 
-        If gudtCommandData(1).mstrConnand = "" Then
+        If gudtCommandData(1).mstrCommand = "" Then
             gint処理タイプ = C_基本
         Else
             ' Val keeps leading digits and gives 0 for text, e.g. "1" gives C_バラ and "x" gives
             ' C_基本.
-            gint処理タイプ = CInt(Val(gudtCommandData(1).mstrConnand)) ''0:通常 1:バラ
+            gint処理タイプ = CInt(Val(gudtCommandData(1).mstrCommand)) ''0:通常 1:バラ
         End If
     End Sub
     '''''''''''''''''''''''''''''''''''''''''''''''''''
