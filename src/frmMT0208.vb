@@ -747,10 +747,8 @@ Public Class frmMT0208
                             .CntFP.cntsubFP_Disp(5)
                             .CntFP.Refresh()
                             .Refresh()
-                            Dim wPDF_File As Integer
-                            wPDF_File = subPDFFile_Out()
                             ' Only status 0 from the file dialog goes on to export.
-                            If wPDF_File = 0 Then
+                            If subPDFFile_Out() = 0 Then
 
                                 .Cursor = Cursors.WaitCursor
                                 .CntFP.mcntFPstrMsg = "ＰＤＦファイル作成中 ・・・"
@@ -1256,7 +1254,6 @@ Public Class frmMT0208
     ''ＣＳＶ処理
     '''''''''''''''''''''''''''''''''''''''''''''''''''
     Private Sub subＣＳＶ書出処理()
-        Dim wstrFile_Name As String
         Dim wintFile_SW As Integer
         With gobjCommDB
             If .FncGET_MSG(26, 26) = True Then gFrmプリント範囲.CntFP.mcntFPstrMsg = .mstrMsg_1 '[  ][OK]
@@ -1275,7 +1272,6 @@ Public Class frmMT0208
         gobjCommDB.mstrCSV_Write_Filter = "CSVファイル(*.csv)|*.CSV"
         gobjCommDB.mstrCSV_Write_Filter_Chk = ".CSV"
         gobjCommDB.pfcCSV_Write_Main()
-        wstrFile_Name = gobjCommDB.mstrCSV_Write_File_Name
         wintFile_SW = gobjCommDB.mintCSV_Write_Status
         ' Status 0 writes the file; 1 shows message 21, 2 shows 22 and anything else 20.
         If wintFile_SW = 0 Then
@@ -1799,7 +1795,6 @@ Public Class frmMT0208
         gobjCommDB.mstrCSV_Write_Filter_Chk = ".PDF"
         gobjCommDB.pfcCSV_Write_Main()
 
-        Dim wstrFile_Name As String = gobjCommDB.mstrCSV_Write_File_Name
         Dim wintFile_SW As Integer = gobjCommDB.mintCSV_Write_Status
         If wintFile_SW = 0 Then
             With gobjCommDB
