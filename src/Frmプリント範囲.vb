@@ -88,11 +88,6 @@ Namespace Frmプリント範囲
         Public Event Frmプリント範囲_Out(ByVal e As Integer)
 
         Private Const C_項目Max As Integer = 23
-        Private Const C_担当者 As Integer = 11
-        Private Const C_品番 As Integer = 16
-        Private Const C_季節 As Integer = 19
-        Private Const C_F終了 As Integer = 1
-        Private Const C_F担当 As Integer = 13
 
         Public mcnnMate As Npgsql.NpgsqlConnection
         Public gobjCommDB As clsCommDB.mclsCommDB
@@ -154,7 +149,8 @@ Namespace Frmプリント範囲
             Dim txtNamed(,) As TextBox = {{txt店舗From, txt店舗To}, {txt日付From, txt日付To}, {txt部門From, txt部門To},
                 {txt仕入先From, txt仕入先To}, {txt委託From, txt委託To}, {txtレポートFrom, txtレポートTo},
                 {txt年月日From, txt年月日To}, {txt年月日２From, txt年月日２To}, {txt年月日３From, txt年月日３To}}
-            Dim intNamed() As Integer = {1, 3, 6, 7, 13, 14, 20, 21, 22}
+            Dim intNamed() As Integer = {frmMT0208.C_店舗, frmMT0208.C_日付, frmMT0208.C_部門, frmMT0208.C_仕入先, frmMT0208.C_委託,
+                frmMT0208.C_レポート, frmMT0208.C_年月日, frmMT0208.C_年月日２, frmMT0208.C_年月日３}
             For intJ As Integer = 0 To intNamed.Length - 1
                 mtxtFrom(intNamed(intJ)) = txtNamed(intJ, 0)
                 mtxtTo(intNamed(intJ)) = txtNamed(intJ, 1)
@@ -214,7 +210,7 @@ Namespace Frmプリント範囲
                         Dim blnShow As Boolean = (.mintFlag = 1)
                         For Each txt As TextBox In New TextBox() {mtxtFrom(intI), mtxtTo(intI)}
                             Dim blnFrom As Boolean = txt Is mtxtFrom(intI)
-                            If intI = C_品番 Then
+                            If intI = frmMT0208.C_品番 Then
                                 txt.Text = Trim(If(blnFrom, .mstrInitFrom, .mstrInitTo))
                             Else
                                 txt.Text = fncDisp(intI, If(blnFrom, .mlngInitFrom, .mlngInitTo))
@@ -311,7 +307,7 @@ Namespace Frmプリント範囲
             Dim blnOK As Boolean = True
             Dim lngValue, lngFrom, lngTo As Long
             With gudt項目Data(intI)
-                If intI <> C_品番 Then
+                If intI <> frmMT0208.C_品番 Then
                     blnOK = fncValue(txt, lngValue)
                     If blnOK AndAlso .mintKey = 1 AndAlso lngValue <> .mlngInitFrom AndAlso lngValue <> .mlngInitTo Then
                         blnOK = Date.TryParseExact(Format(lngValue, "00000000"), "yyyyMMdd", Globalization.CultureInfo.InvariantCulture,
@@ -323,7 +319,7 @@ Namespace Frmプリント範囲
                     End If
                 End If
                 If blnOK Then
-                    If intI <> C_品番 AndAlso .mintKey = 1 Then txt.Text = fncDisp(intI, lngValue)
+                    If intI <> frmMT0208.C_品番 AndAlso .mintKey = 1 Then txt.Text = fncDisp(intI, lngValue)
                     If mblnERR_On Then
                         mblnERR_On = False
                         CntFP.mcntFPstrMsg = ""
@@ -358,7 +354,7 @@ Namespace Frmプリント範囲
                         Return True
                     Case Keys.Alt
                         If keyCode = Keys.F4 Then
-                            subFkey_Press(C_F終了)
+                            subFkey_Press(frmMT0208.C_F終了)
                             Return True
                         End If
                 End Select
@@ -374,7 +370,7 @@ Namespace Frmプリント範囲
             If intKey < 1 OrElse intKey > 24 OrElse Not Fkey(intKey) Then Exit Sub
             If mtxtLast IsNot Nothing AndAlso mtxtLast.Visible Then fnc項目Check(mtxtLast)
             Dim strMsg As String = ""
-            If intKey = C_F担当 Then strMsg = fnc担当者変更()
+            If intKey = frmMT0208.C_F担当 Then strMsg = fnc担当者変更()
             RaiseEvent Frmプリント範囲_Out(intKey)
             If mblnClosing OrElse IsDisposed Then Exit Sub
             ' Shown after Out, whose handler clears the message line.
@@ -409,7 +405,7 @@ Namespace Frmプリント範囲
                     CntHP.mcntHP_Disp()
                     Return ""
                 End If
-                Return If(gudt項目Data IsNot Nothing AndAlso UBound(gudt項目Data) >= C_担当者, Trim(gudt項目Data(C_担当者).mstrMemo1), "")
+                Return If(gudt項目Data IsNot Nothing AndAlso UBound(gudt項目Data) >= frmMT0208.C_担当者, Trim(gudt項目Data(frmMT0208.C_担当者).mstrMemo1), "")
             End Using
         End Function
 
@@ -428,7 +424,7 @@ Namespace Frmプリント範囲
         Public Sub Sub季節自由選択()
             gdtb季節 = New DataTable
             fncSQL_Fill(fncConnection(), gdtb季節, "SELECT sub AS ""CD"", nm AS ""NM"" FROM sname WHERE kaisya = @p0 AND main = @p1 ORDER BY sub",
-                        fncKaisya(), C_季節)
+                        fncKaisya(), frmMT0208.C_季節)
         End Sub
 
         ''' <summary>A new table (CD Int32 primary key, NM) filled with the company's rows of the master.</summary>
